@@ -1,0 +1,4 @@
+Partial Public Class frmGasFinder
+    Inherits System.Windows.Forms.Form
+
+End Class
