@@ -251,6 +251,20 @@ Module Search
     End Function
 End Module
 
+''' <summary>
+''' One site's page in a search: the provider's name, which keys it in its entry's
+''' WebResultPages, and the address the site's browser last completed.
+''' </summary>
+Public Class WebResultPage
+    Public Provider As String
+    Public URL As String
+
+    Public Sub New(ByVal Provider As String, ByVal URL As String)
+        Me.Provider = Provider
+        Me.URL = URL
+    End Sub
+End Class
+
 Public Class SearchForm
     Public Name As String
     Public Description As String

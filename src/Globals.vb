@@ -148,6 +148,30 @@ Module Globals
         Return Nothing
     End Function
 
+    ''' <summary>
+    ''' The provider of that name in the current search, or Nothing where there is none.
+    ''' </summary>
+    Public Function FindCurrentProvider(ByVal Name As String) As Provider
+        Try
+            If CurrentProviders.Contains(Name) Then Return CurrentProviders(Name)
+        Catch ex As Exception
+            LogError(ex)
+        End Try
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' The provider of that name among all sites, or Nothing where there is none.
+    ''' </summary>
+    Public Function FindGasProvider(ByVal Name As String) As Provider
+        Try
+            If GasProviders.Contains(Name) Then Return GasProviders(Name)
+        Catch ex As Exception
+            LogError(ex)
+        End Try
+        Return Nothing
+    End Function
+
     Public Sub KillOldCacheEntries()
         Dim diCache As DirectoryInfo
         Dim Files() As FileInfo
@@ -156,7 +180,7 @@ Module Globals
         Try
             diCache = New DirectoryInfo(sCachePath)
             ' One failed delete ends the loop; the files not yet reached stay.
-            Files = diCache.GetFiles("*.XML")
+            Files = diCache.GetFiles("*.xml")
             For Each File As FileInfo In Files
                 ' With CacheDayLimit = 10, a file created more than 10 days before now is deleted.
                 ' CreationTime is used, so rewriting a file does not make it younger.

@@ -123,6 +123,38 @@ Partial Public Class frmGasFinder
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Reads back what Data.SaveUserConfig wrote. With no GF.cfg the designer's defaults stay.
+    ''' </summary>
+    Public Sub LoadUserConfig()
+        Dim sr As StreamReader, Pair() As String
+        Try
+            If Dir(sAppPath & ConfigFile) <> Nothing Then
+                sr = New StreamReader(sAppPath & ConfigFile)
+                While Not sr.EndOfStream
+                    Pair = Split(sr.ReadLine, "=", 2)
+                    Select Case Pair(0)
+                        Case "Left" : LastLeft = Pair(1)
+                        Case "Top" : LastTop = Pair(1)
+                        Case "Width" : LastWidth = Pair(1)
+                        Case "Height" : LastHeight = Pair(1)
+                        Case "AutoRun"
+                            bAutoFind = BoolVal(Pair(1))
+                            tsmAutoFind.Checked = bAutoFind
+                        Case "Browser"
+                            SetDefaultBrowser(Pair(1) = BrowserTypes.BT_EXPLORER, Pair(1) = BrowserTypes.BT_FIREFOX, Pair(1) = BrowserTypes.BT_OPERA)
+                        Case "Zip" : SetOrAddFieldValue("txtZipCode", Pair(1), pnlSearchForm)
+                        Case "Radius" : SetOrAddFieldValue("txtRadius", Pair(1), pnlSearchForm)
+                    End Select
+                End While
+                sr.Close()
+                SetBounds(LastLeft, LastTop, LastWidth, LastHeight)
+            End If
+        Catch ex As Exception
+            LogError(ex, Nothing, Nothing)
+        End Try
+    End Sub
+
     Private Sub MakeGasProviders()
         Try
             ' Only pane 1 supplies providers, one per URL entry. Providers are keyed by name, so a
@@ -211,7 +243,7 @@ Partial Public Class frmGasFinder
         Dim ds As New DataSet()
         Try
             Dim dt As DataTable
-            Dim sFile As String = sAppPath & "GF.xml"
+            Dim sFile As String = sAppPath & "GF.XML"
             If (Dir(sFile) <> vbNullString) Then
                 ds.ReadXml(sFile)
                 With ds

@@ -5,16 +5,6 @@ Imports System.Text
 Partial Public Class frmGasFinder
     Inherits System.Windows.Forms.Form
 
-    Public bSearching As Boolean
-
-    Private MenuCombo As ComboBox
-    Private FirstTab As Short
-
-    Friend WithEvents tscTargets As System.Windows.Forms.ToolStripComboBox
-    Friend WithEvents pnlSearchForm As System.Windows.Forms.Panel
-    Friend WithEvents pnlProgress As System.Windows.Forms.Panel
-    Friend WithEvents lblStatus As System.Windows.Forms.Label
-
     Private Sub tsmRemoveField_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmRemoveField.Click
         Dim Entry As Short = MenuCombo.SelectedIndex
         Try

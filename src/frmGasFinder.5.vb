@@ -792,24 +792,24 @@ Partial Public Class frmGasFinder
 
             Select Case tabData.TabType
 
-                Case TabTypes.TAB_PROVIDER
+                Case TabTypes.TT_STD
 
                     ' Avoid repainting the Active tab
                     If Not tabData.Name = ActiveTab Then
                         PaintTab(tabData, True, False)
                     End If
 
-                Case TabTypes.TAB_LIST
+                Case TabTypes.TT_LIST
 
                     PaintScrollTab(ListName, True, AllTabs.Count = 0)
 
-                Case TabTypes.TAB_SCROLLLEFT
+                Case TabTypes.TT_SCROLL_LEFT
 
                     ' Scroll-left is painted disabled when there are no tabs or FirstTab is below
                     ' 2.
                     PaintScrollTab(ScrollLeftName, True, AllTabs.Count = 0 Or FirstTab < 2)
 
-                Case TabTypes.TAB_SCROLLRIGHT
+                Case TabTypes.TT_SCROLL_RIGHT
 
                     ' Scroll-right is painted disabled when there are no tabs or LastTab has
                     ' reached the tab count.

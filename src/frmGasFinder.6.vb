@@ -12,7 +12,7 @@ Partial Public Class frmGasFinder
             Dim SelectedTab As frmGasFinder.Tab = FindTab(sender.tag)
 
             Select Case SelectedTab.TabType
-                Case TabTypes.Normal
+                Case TabTypes.TT_STD
                     ' The active tab keeps its look when the pointer leaves it.
                     If SelectedTab.Name <> ActiveTab Then PaintTab(SelectedTab, False, False)
                     ' A new ToolTip is attached on each leave, carrying the full tab text on the
@@ -20,13 +20,13 @@ Partial Public Class frmGasFinder
                     SelectedTab.ToolTip = Nothing
                     SelectedTab.ToolTip = New ToolTip
                     SelectedTab.ToolTip.SetToolTip(SelectedTab.Panel.Controls(0), SelectedTab.Text)
-                Case TabTypes.List
+                Case TabTypes.TT_LIST
                     PaintScrollTab(ListName, False, AllTabs.Count = 0)
-                Case TabTypes.ScrollLeft
+                Case TabTypes.TT_SCROLL_LEFT
                     ' The left button is dimmed when there are no tabs or the first tab is already
                     ' in view. The right button is dimmed when the last tab is in view.
                     PaintScrollTab(ScrollLeftName, False, ((AllTabs.Count = 0) Or (FirstTab < 2)))
-                Case TabTypes.ScrollRight
+                Case TabTypes.TT_SCROLL_RIGHT
                     PaintScrollTab(ScrollRightName, False, ((AllTabs.Count = 0) Or (LastTab >= AllTabs.Count)))
             End Select
         Catch ex As Exception
@@ -41,13 +41,13 @@ Partial Public Class frmGasFinder
             Dim SelectedTab As frmGasFinder.Tab = FindTab(sender.tag)
 
             Select Case SelectedTab.TabType
-                Case TabTypes.List
+                Case TabTypes.TT_LIST
                     ' The list opens only when there is more than one tab. It is placed under the
                     ' list button, 22 px up from the bottom of the tab strip.
                     If AllTabs.Count > 1 Then
                         ShowTabList(New System.Drawing.Point(pnlTabs.Left + pnlTabsOuter.Left + sender.Left + 2, pnlResultsMain.Top + pnlTabs.Top + pnlTabs.Height - 22))
                     End If
-                Case TabTypes.ScrollLeft
+                Case TabTypes.TT_SCROLL_LEFT
                     If FirstTab > 1 Then
                         ' The first step happens at once on press; the timer then keeps scrolling
                         ' while the button is held.
@@ -58,7 +58,7 @@ Partial Public Class frmGasFinder
                         TabScrollDir = -1
                         tmrScrollTab.Enabled = True
                     End If
-                Case TabTypes.ScrollRight
+                Case TabTypes.TT_SCROLL_RIGHT
                     If LastTab < AllTabs.Count Then
                         FirstTab = FirstTab + 1
                         MakeInnerTabs()
@@ -66,7 +66,7 @@ Partial Public Class frmGasFinder
                         TabScrollDir = 1
                         tmrScrollTab.Enabled = True
                     End If
-                Case TabTypes.Normal
+                Case TabTypes.TT_STD
                     If SelectedTab.Name <> ActiveTab Then ChangeActiveTab(SelectedTab)
             End Select
         Catch ex As Exception
@@ -124,11 +124,11 @@ Partial Public Class frmGasFinder
         Try
             Dim SelectedTab As frmGasFinder.Tab = FindTab(sender.Tag)
             Select Case SelectedTab.TabType
-                Case TabTypes.ScrollLeft
+                Case TabTypes.TT_SCROLL_LEFT
                     tmrScrollTab.Enabled = False
                     ' Restores the 500 ms delay so the next hold waits before repeating.
                     tmrScrollTab.Interval = 500
-                Case TabTypes.ScrollRight
+                Case TabTypes.TT_SCROLL_RIGHT
                     tmrScrollTab.Enabled = False
                     tmrScrollTab.Interval = 500
             End Select
