@@ -1,0 +1,90 @@
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The real main form, made and run on a UI thread of its own as the program runs it, with the
+''' data files that the build copies beside the exe. Tests act on it through OnUI.
+''' </summary>
+Public Module App
+
+    Public ReadOnly Folder As String = AppDomain.CurrentDomain.BaseDirectory
+    Private MainForm As Global.GasFinder.frmGasFinder
+
+    ''' <summary>
+    ''' Starts the form once, with no cache, searches, config or error log left from a run before.
+    ''' </summary>
+    Public Function Main() As Global.GasFinder.frmGasFinder
+        SyncLock Folder
+            If MainForm Is Nothing Then
+                For Each Name As String In {"Cache", "Searches"}
+                    If Directory.Exists(Folder & Name) Then Directory.Delete(Folder & Name, True)
+                Next
+                For Each Name As String In {"GF.cfg", "GF.mem", "ErrorLog.txt"}
+                    File.Delete(Folder & Name)
+                Next
+                Dim Shown As New ManualResetEvent(False)
+                Dim UIThread As New Thread(
+                    Sub()
+                        Dim Form As Global.GasFinder.frmGasFinder = Global.GasFinder.My.MyProject.Forms.frmGasFinder
+                        AddHandler Form.Shown, Sub() Shown.Set()
+                        MainForm = Form
+                        Application.Run(Form)
+                    End Sub)
+                UIThread.IsBackground = True
+                UIThread.SetApartmentState(ApartmentState.STA)
+                UIThread.Start()
+                If Not Shown.WaitOne(60000) Then Throw New TimeoutException("The main window did not open.")
+            End If
+        End SyncLock
+        Return MainForm
+    End Function
+
+    Public Sub OnUI(ByVal Work As Action)
+        Main().Invoke(Work)
+    End Sub
+
+    Public Function OnUI(Of T)(ByVal Work As Func(Of T)) As T
+        Return Main().Invoke(Work)
+    End Function
+
+    Public Function WaitFor(ByVal Condition As Func(Of Boolean), Optional ByVal Seconds As Integer = 30) As Boolean
+        Dim Limit As Date = Date.Now.AddSeconds(Seconds)
+        Do
+            If OnUI(Condition) Then Return True
+            Thread.Sleep(100)
+        Loop While Date.Now < Limit
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Starts Work on the UI thread, waits for the modal dialog it opens, hands that dialog to
+    ''' Answer on the UI thread, then waits for Work to end.
+    ''' </summary>
+    Public Sub WithDialog(ByVal Work As Action, ByVal Answer As Action(Of Form))
+        Dim Running As IAsyncResult = Main().BeginInvoke(Work)
+        Assert.True(WaitFor(Function() ModalDialog() IsNot Nothing), "No dialog opened.")
+        OnUI(Sub() Answer(ModalDialog()))
+        Main().EndInvoke(Running)
+    End Sub
+
+    Private Function ModalDialog() As Form
+        For Each Form As Form In Application.OpenForms
+            If Form.Modal AndAlso Form.Visible Then Return Form
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' The UI thread's File > Choose Sites dialog, the one the program fills and reads.
+    ''' </summary>
+    Public Function ChooseSites() As Global.GasFinder.frmChooseProviders
+        Return Global.GasFinder.My.MyProject.Forms.frmChooseProviders
+    End Function
+
+    Public Function ErrorLog() As String
+        If File.Exists(Folder & "ErrorLog.txt") Then Return File.ReadAllText(Folder & "ErrorLog.txt")
+        Return ""
+    End Function
+
+End Module

@@ -1,0 +1,132 @@
+Imports GasFinder
+
+''' <summary>
+''' What the program keeps on disk: saved searches, the recent-search cache, the chosen sites and
+''' the user's settings, each written and read back through the program's own calls.
+''' </summary>
+Public Class DataTests
+
+    Private Function Entry(ByVal Added As String, ByVal Zip As String, ByVal Radius As String) As ResultCacheEntry
+        Dim Result As New ResultCacheEntry(Added)
+        Result.Zip = Zip
+        Result.Radius = Radius
+        Return Result
+    End Function
+
+    <Fact>
+    Public Sub ASavedSearchIsListedAndReadBackWithItsPages()
+        Main()
+        Dim Saved As ResultCacheEntry = Entry("12/14/2026 9:05:00 AM", "60601", "15")
+        Saved.WebResultPages.Add(New WebResultPage("Gas Price Watch", "http://localhost:8077/watch/prices?zip=60601"), "Gas Price Watch")
+        Saved.WebResultPages.Add(New WebResultPage("Fuel Finder", ""), "Fuel Finder")
+        Dim Listed = OnUI(Function()
+                              Data.SaveResults(Globals.sSearchesPath, "Near work", "Desc", Saved)
+                              Dim List As New ListView
+                              Globals.ShowSavedResults(List)
+                              Return List.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text))).ToArray()
+                          End Function)
+        Assert.Equal({"Near work|12/14/2026 9:05:00 AM|60601|15"}, Listed)
+
+        Dim Read As ResultCacheEntry = OnUI(Function() Data.LoadResults(Globals.sSearchesPath & "Near work.xml"))
+        Assert.Equal(Saved.ToString, Read.ToString)
+        Assert.Equal("http://localhost:8077/watch/prices?zip=60601", CType(Read.WebResultPages("Gas Price Watch"), WebResultPage).URL)
+        Assert.Equal("Fuel Finder", CType(Read.WebResultPages("Fuel Finder"), WebResultPage).Provider)
+        File.Delete(Folder & "Searches/Near work.xml")
+    End Sub
+
+    <Fact>
+    Public Sub TheCacheIsRestoredInTheComboOrderSoRemoveEntryDeletesTheSelectedSearch()
+        Dim Form As frmGasFinder = Main()
+        Dim Kept = OnUI(Function()
+                            Globals.ResultsCache.Clear()
+                            Form.tscTargets.Items.Clear()
+                            For Each e As ResultCacheEntry In {Entry("12/15/2026 10:00:00 AM", "60601", "5"), Entry("12/15/2026 1:00:00 PM", "60601", "10"), Entry("12/15/2026 11:00:00 AM", "94103", "20")}
+                                Globals.ResultsCache.Add(e, e.ToString)
+                            Next
+                            Data.SaveCache()
+                            Globals.ResultsCache.Clear()
+                            Data.RestoreCache()
+                            For i As Integer = 0 To Form.tscTargets.Items.Count - 1
+                                Assert.Same(Form.tscTargets.Items(i), Globals.ResultsCache(i + 1))
+                            Next
+                            Form.tscTargets.SelectedIndex = 1
+                            Form.tsmRemoveResults.PerformClick()
+                            Return Globals.ResultsCache.Cast(Of ResultCacheEntry)().Select(Function(e) e.ToString).ToArray()
+                        End Function)
+        Dim Files = Directory.GetFiles(Folder & "Cache").Select(Function(f) Path.GetFileNameWithoutExtension(f)).OrderBy(Function(f) f).ToArray()
+        Assert.Equal(2, Kept.Length)
+        Assert.Equal(Kept.Select(Function(k) Globals.FixFileName(k)).OrderBy(Function(f) f), Files)
+        OnUI(Sub()
+                 Globals.ResultsCache.Clear()
+                 Form.tscTargets.Items.Clear()
+             End Sub)
+        For Each f In Directory.GetFiles(Folder & "Cache")
+            File.Delete(f)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub SiteChoicesAreReadBackAndASiteTheFileDoesNotNameStaysChecked()
+        Main()
+        Dim Rows = Function() ChooseSites().lvwProviders.Items.Cast(Of ListViewItem)()
+        Try
+            Dim Checks = OnUI(Function()
+                                  Rows()(1).Checked = False
+                                  Data.SaveSearchProviders()
+                                  ChooseSites().Init()
+                                  Data.LoadSearchProviders()
+                                  Return Rows().Select(Function(r) r.Checked).ToArray()
+                              End Function)
+            Assert.Equal({True, False, True}, Checks)
+            Assert.Contains("F" & vbTab & "Pump Prices", File.ReadAllText(Folder & "GF.PVD"))
+
+            File.WriteAllText(Folder & "GF.PVD", "F" & vbTab & "Fuel Finder" & vbLf)
+            Checks = OnUI(Function()
+                              ChooseSites().Init()
+                              Data.LoadSearchProviders()
+                              Return Rows().Select(Function(r) r.Checked).ToArray()
+                          End Function)
+            Assert.Equal({True, True, False}, Checks)
+        Finally
+            OnUI(Sub()
+                     ChooseSites().Init()
+                     Data.SaveSearchProviders()
+                 End Sub)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub UserConfigBringsBackTheWindowAutoRunTheBrowserAndTheLastZipAndRadius()
+        Dim Form As frmGasFinder = Main()
+        Dim Field = Function(Name As String) SearchForms.FindControl(Name, Form.pnlSearchForm)
+        Try
+            Dim Read = OnUI(Function()
+                                Form.SetBounds(40, 30, 900, 700)
+                                Field("txtZipCode").Text = "60601"
+                                Field("txtRadius").Text = "15"
+                                Globals.bAutoFind = True
+                                Form.SetDefaultBrowser(False, True, False)
+                                Data.SaveUserConfig()
+
+                                Form.SetBounds(0, 0, 1000, 900)
+                                Field("txtZipCode").Text = ""
+                                Field("txtRadius").Text = ""
+                                Globals.bAutoFind = False
+                                Form.SetDefaultBrowser(True, False, False)
+                                Form.LoadUserConfig()
+                                Return {Form.Bounds.ToString, Field("txtZipCode").Text, Field("txtRadius").Text,
+                                        Form.tsmAutoFind.Checked.ToString, Globals.DefaultBrowser.ToString}
+                            End Function)
+            Assert.Equal({New Drawing.Rectangle(40, 30, 900, 700).ToString, "60601", "15", "True", "BT_FIREFOX"}, Read)
+            Assert.True(Globals.bAutoFind)
+        Finally
+            OnUI(Sub()
+                     Globals.bAutoFind = False
+                     Form.tsmAutoFind.Checked = False
+                     Form.SetDefaultBrowser(True, False, False)
+                 End Sub)
+            File.Delete(Folder & "GF.cfg")
+        End Try
+    End Sub
+
+End Class
