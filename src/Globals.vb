@@ -225,7 +225,7 @@ Module Globals
 
         Try
             Picy = New PictureBox
-            PicMap = New Bitmap(Width, 6, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
+            PicMap = New Bitmap(Width, 6, System.Drawing.Imaging.PixelFormat.Format32bppRgb)
             Picy.Image = PicMap
             PicGfx = Graphics.FromImage(PicMap)
             DividerPanel.Width = Width

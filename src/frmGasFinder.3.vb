@@ -220,11 +220,11 @@ Partial Public Class frmGasFinder
             ' The previous bitmaps are disposed before being replaced, because this runs more than
             ' once during start-up.
             If Not i1 Is Nothing Then i1.Dispose()
-            i1 = New Bitmap(Me.Width, pnlTop.Height, Imaging.PixelFormat.Format24bppRgb)
+            i1 = New Bitmap(Me.Width, pnlTop.Height, Imaging.PixelFormat.Format32bppRgb)
             pbTop.Image = i1
 
             If Not i2 Is Nothing Then i2.Dispose()
-            i2 = New Bitmap(pnlBottom.Width, pnlBottom.Height, Imaging.PixelFormat.Format24bppRgb)
+            i2 = New Bitmap(pnlBottom.Width, pnlBottom.Height, Imaging.PixelFormat.Format32bppRgb)
             pbBottom.Image = i2
 
             PaintTop(pbTop, 166, "GasFinder")

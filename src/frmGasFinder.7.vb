@@ -278,7 +278,7 @@ Partial Public Class frmGasFinder
 
             ' PaintTab draws into this bitmap. It is sized to the panel at creation and is not
             ' resized afterwards.
-            b = New Bitmap(Tb.Panel.Width, Tb.Panel.Height, Imaging.PixelFormat.Format24bppRgb)
+            b = New Bitmap(Tb.Panel.Width, Tb.Panel.Height, Imaging.PixelFormat.Format32bppRgb)
 
             pb.Image = b
             pnlHost.Controls.Add(Tb.Panel)
@@ -300,7 +300,7 @@ Partial Public Class frmGasFinder
 
         Dim pb As New PictureBox
         ' A new picture box and bitmap, sized to the bar as it is now, are added on each call.
-        Dim b As New Bitmap(pnlTabBar.Width, pnlTabBar.Height, Imaging.PixelFormat.Format24bppRgb)
+        Dim b As New Bitmap(pnlTabBar.Width, pnlTabBar.Height, Imaging.PixelFormat.Format32bppRgb)
         Dim g As Graphics = Graphics.FromImage(b)
 
         Try
