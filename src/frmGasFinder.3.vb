@@ -169,6 +169,8 @@ Partial Public Class frmGasFinder
 
                     'Set up browser default event handlers
                     .Browser.ScriptErrorsSuppressed = True
+                    .Browser.IsWebBrowserContextMenuEnabled = False
+                    .Browser.ContextMenuStrip = cmsBrowser
                     AddHandler .Browser.DocumentCompleted, AddressOf MetaDocHandlers.BrowserDocumentCompleted
                     AddHandler .Browser.ProgressChanged, AddressOf MetaDocHandlers.BrowserProgressChanged
                     AddHandler .Browser.Navigated, AddressOf BrowserNavigated
