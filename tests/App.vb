@@ -35,10 +35,37 @@ Public Module App
                 UIThread.SetApartmentState(ApartmentState.STA)
                 UIThread.Start()
                 If Not Shown.WaitOne(60000) Then Throw New TimeoutException("The main window did not open.")
+                ' At the end of the run the window's loop ends before the runtime does.
+                AddHandler AppDomain.CurrentDomain.ProcessExit,
+                    Sub()
+                        MainForm.BeginInvoke(New Action(AddressOf Application.ExitThread))
+                        UIThread.Join(5000)
+                    End Sub
+                StartSites()
             End If
         End SyncLock
         Return MainForm
     End Function
+
+    ''' <summary>
+    ''' The stand-in gas-price sites, started as the README's start command starts them, on the
+    ''' port GF.XML names, and ended with the test run.
+    ''' </summary>
+    Private Sub StartSites()
+        Dim Sites As Process = Process.Start(New ProcessStartInfo("mono", "GasSites.exe 8077") With {.WorkingDirectory = Folder, .UseShellExecute = False})
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() Sites.Kill()
+        For Attempt As Integer = 1 To 100
+            Try
+                Using Client As New Net.WebClient
+                    Client.DownloadString("http://localhost:8077/pump/")
+                    Exit Sub
+                End Using
+            Catch ex As Net.WebException
+                Thread.Sleep(200)
+            End Try
+        Next
+        Throw New TimeoutException("The gas sites did not start.")
+    End Sub
 
     Public Sub OnUI(ByVal Work As Action)
         Main().Invoke(Work)
@@ -80,6 +107,13 @@ Public Module App
     ''' </summary>
     Public Function ChooseSites() As Global.GasFinder.frmChooseProviders
         Return Global.GasFinder.My.MyProject.Forms.frmChooseProviders
+    End Function
+
+    ''' <summary>
+    ''' The text of a message box: Mono's draws it from a field, with no control that holds it.
+    ''' </summary>
+    Public Function MessageText(ByVal Box As Form) As String
+        Return Box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Box)
     End Function
 
     Public Function ErrorLog() As String

@@ -109,8 +109,10 @@ Public Class DataTests
                                 Data.SaveUserConfig()
 
                                 Form.SetBounds(0, 0, 1000, 900)
-                                Field("txtZipCode").Text = ""
-                                Field("txtRadius").Text = ""
+                                For Each Name As String In {"txtZipCode", "txtRadius"}
+                                    CType(Field(Name), ComboBox).SelectedIndex = -1
+                                    Field(Name).Text = ""
+                                Next
                                 Globals.bAutoFind = False
                                 Form.SetDefaultBrowser(True, False, False)
                                 Form.LoadUserConfig()

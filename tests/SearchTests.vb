@@ -1,0 +1,118 @@
+Imports GasFinder
+
+''' <summary>
+''' Jobs 2, 3 and 6: a Find through the real frmGasFinder against the stand-in sites, the form a
+''' site needs filled, and moving between pages in a site's tab.
+''' </summary>
+Public Class SearchTests
+
+    Private ReadOnly Form As frmGasFinder = Main()
+
+    Private Function Browser(ByVal Site As String) As GasFinder.WebBrowser
+        Return CType(Globals.GasProviders(Site), Provider).Browser
+    End Function
+
+    ''' <summary>
+    ''' The page a site's tab shows.
+    ''' </summary>
+    Private Function PageText(ByVal Site As String) As String
+        Return OnUI(Function() Browser(Site).Controls(0).Text)
+    End Function
+
+    Private Function Stations(ByVal Site As String) As String()
+        Return Text.RegularExpressions.Regex.Matches(PageText(Site), "<tr><td>(?:<a [^>]*>)?([^<]+)<").Cast(Of Text.RegularExpressions.Match)() _
+            .Select(Function(m) Net.WebUtility.HtmlDecode(m.Groups(1).Value)).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' Types the terms into the search fields, clicks Find, and waits until every site is done
+    ''' and the form-filled site shows the page its form returned.
+    ''' </summary>
+    Private Sub Find(ByVal Zip As String, ByVal Radius As String, ByVal Grade As Integer)
+        OnUI(Sub()
+                 SearchForms.FindControl("txtZipCode", Form.pnlSearchForm).Text = Zip
+                 SearchForms.FindControl("txtRadius", Form.pnlSearchForm).Text = Radius
+                 CType(SearchForms.FindControl("cboGrade", Form.pnlSearchForm), ComboBox).SelectedIndex = Grade
+                 Form.btnSearch.PerformClick()
+             End Sub)
+        Assert.True(WaitFor(Function() Not Form.pnlProgress.Visible AndAlso Browser("Pump Prices").Url.AbsolutePath = "/pump/prices"), "The search did not finish.")
+    End Sub
+
+    <Fact>
+    Public Sub FindLoadsEachSiteInItsTabWithTheStationsInTheGradesOrder()
+        Dim Statuses As New List(Of String)
+        Dim Record As PaintEventHandler = Sub() Statuses.Add(Form.lblStatus.Text & " | " & Form.ttProgress.GetToolTip(Form.lblStatus))
+        OnUI(Sub() AddHandler Form.lblStatus.Paint, Record)
+        Find("60601", "10", 2)
+        OnUI(Sub() RemoveHandler Form.lblStatus.Paint, Record)
+
+        Dim Today As String = Date.Now.ToString("yyyyMMdd")
+        Assert.Equal({"http://localhost:8077/watch/prices?zip=60601&radius=10&grade=3",
+                      "http://localhost:8077/pump/prices?zip=60601&find=Find",
+                      "http://localhost:8077/fuel/search?z=60601&r=10&g=premium&on=" & Today},
+                     OnUI(Function() {"Gas Price Watch", "Pump Prices", "Fuel Finder"}.Select(Function(s) Browser(s).Url.ToString).ToArray()))
+        Dim ByPremium = {"South Loop Station", "Loop Gas & Go", "Lincoln Park Pump", "Lakefront Fuel", "Wacker Petro", "Bridgeport Auto Fuel"}
+        Assert.Equal(ByPremium, Stations("Gas Price Watch"))
+        Assert.Equal(ByPremium, Stations("Fuel Finder"))
+        Assert.Contains("Prices on " & Date.Now.ToString("MMMM d, yyyy", Globalization.CultureInfo.InvariantCulture), PageText("Fuel Finder"))
+        Assert.Equal({"Bridgeport Auto Fuel", "Lincoln Park Pump", "Wacker Petro", "Lakefront Fuel", "South Loop Station", "Loop Gas & Go"}, Stations("Pump Prices"))
+
+        Assert.Equal({"Gas Price Watch", "Pump Prices", "Fuel Finder"}, OnUI(Function() Form.pnlTabsInner.Controls.Cast(Of Control)().OrderBy(Function(c) c.Left).Select(Function(c) c.Name).ToArray()))
+        ' Each site done counts up the status, and its tooltip names the sites still waiting.
+        For Done As Integer = 1 To 3
+            Dim Count As String = "Finding...   " & Done & "/3 done | "
+            Dim Status As String = Statuses.Last(Function(s) s.StartsWith(Count))
+            Assert.Equal(3 - Done, Status.Substring(Count.Length).Split({", "}, StringSplitOptions.RemoveEmptyEntries).Length)
+        Next
+        Assert.Equal("60601 - 10 miles", OnUI(Function() Form.tscTargets.Text.Substring(Form.tscTargets.Text.IndexOf(" - ") + 3)))
+        Assert.Contains("#txtZipCode" & vbLf & "60601", File.ReadAllText(Folder & "GF.mem").Replace(vbCr, ""))
+        Assert.Equal("", ErrorLog())
+    End Sub
+
+    <Fact>
+    Public Sub FindListsEveryProblemWithTheZipAndRadiusInOneMessageAndSearchesNothing()
+        Dim Searches As Integer = OnUI(Function() Globals.ResultsCache.Count)
+        Dim Caption As String = Nothing, Message As String = Nothing
+        OnUI(Sub()
+                 SearchForms.FindControl("txtZipCode", Form.pnlSearchForm).Text = ""
+                 SearchForms.FindControl("txtRadius", Form.pnlSearchForm).Text = "60"
+             End Sub)
+        WithDialog(Sub() Form.btnSearch.PerformClick(),
+                   Sub(Box)
+                       Caption = Box.Text
+                       Message = MessageText(Box)
+                       Box.Close()
+                   End Sub)
+        Assert.Equal("Error in Query", Caption)
+        Assert.Contains("No Zip Code has been entered", Message)
+        Assert.Contains("The Search Radius must be from 2 to 50 miles", Message)
+        Assert.Equal(Searches, OnUI(Function() Globals.ResultsCache.Count))
+    End Sub
+
+    <Fact>
+    Public Sub OpenLinkHereLoadsTheLinkThenBackAndForwardMoveBetweenTheTwoPages()
+        Find("60601", "10", 0)
+        Dim Prices As String = OnUI(Function() Browser("Gas Price Watch").Url.ToString)
+        Dim Station As String = "http://localhost:8077/watch/station?id=6"
+        OnUI(Sub()
+                 ' The user clicks on the first station's link in the page, then right-clicks there.
+                 Dim Page As TextBox = Browser("Gas Price Watch").Controls(0)
+                 Page.SelectionStart = Page.Text.IndexOf(Station)
+                 Form.cmsBrowser.Show(Page, 0, 0)
+             End Sub)
+        Assert.True(OnUI(Function() Form.tsmOpenLinkHere.Enabled))
+        OnUI(Sub()
+                 Form.tsmOpenLinkHere.PerformClick()
+                 Form.cmsBrowser.Close()
+             End Sub)
+        Assert.True(WaitFor(Function() Browser("Gas Price Watch").Url.ToString = Station AndAlso Form.tsbBack.Enabled))
+        Assert.Contains("<h2>Bridgeport Auto Fuel</h2>", PageText("Gas Price Watch"))
+
+        OnUI(Sub() Form.tsbBack.PerformClick())
+        Assert.True(WaitFor(Function() Browser("Gas Price Watch").Url.ToString = Prices AndAlso Form.tsbForward.Enabled))
+        OnUI(Sub() Form.tsbForward.PerformClick())
+        Assert.True(WaitFor(Function() Browser("Gas Price Watch").Url.ToString = Station AndAlso Not Form.tsbForward.Enabled))
+        Assert.Equal("", ErrorLog())
+    End Sub
+
+End Class
