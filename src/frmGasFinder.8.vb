@@ -90,7 +90,7 @@ Partial Public Class frmGasFinder
                 If AllTabs.Count > 0 Then
                     ' The tab now at the closed tab's position becomes active, or the one before
                     ' it when the closed tab was at the end.
-                    If idx < AllTabs.Count Then
+                    If idx <= AllTabs.Count Then
                         ActiveTab = AllTabs(idx).Name
                     Else
                         ActiveTab = AllTabs(idx - 1).Name

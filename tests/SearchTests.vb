@@ -8,6 +8,10 @@ Public Class SearchTests
 
     Private ReadOnly Form As frmGasFinder = Main()
 
+    Public Sub New()
+        File.Delete(Folder & "ErrorLog.txt")
+    End Sub
+
     Private Function Browser(ByVal Site As String) As GasFinder.WebBrowser
         Return CType(Globals.GasProviders(Site), Provider).Browser
     End Function
@@ -66,6 +70,21 @@ Public Class SearchTests
         Next
         Assert.Equal("60601 - 10 miles", OnUI(Function() Form.tscTargets.Text.Substring(Form.tscTargets.Text.IndexOf(" - ") + 3)))
         Assert.Contains("#txtZipCode" & vbLf & "60601", File.ReadAllText(Folder & "GF.mem").Replace(vbCr, ""))
+        Assert.Equal("", ErrorLog())
+    End Sub
+
+    <Fact>
+    Public Sub ClosingTheActiveTabMakesTheTabInItsPlaceActiveAndShowsItsPage()
+        Find("60601", "10", 0)
+        Dim CloseActiveTab = Function() OnUI(Function()
+                                                 ' A user's click on the x that the active tab shows.
+                                                 GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                                                     .Invoke(Form.lblCloseTab, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+                                                 Return Form.ActiveTab & " | " & CType(Globals.CurrentBrowser().Tag, String) & " | " &
+                                                        String.Join(", ", Form.pnlTabsInner.Controls.Cast(Of Control)().OrderBy(Function(c) c.Left).Select(Function(c) c.Name))
+                                             End Function)
+        Assert.Equal("Pump Prices | Pump Prices | Pump Prices, Fuel Finder", CloseActiveTab())
+        Assert.Equal("Fuel Finder | Fuel Finder | Fuel Finder", CloseActiveTab())
         Assert.Equal("", ErrorLog())
     End Sub
 
