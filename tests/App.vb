@@ -10,6 +10,10 @@ Public Module App
 
     Public ReadOnly Folder As String = AppDomain.CurrentDomain.BaseDirectory
     Private MainForm As Global.GasFinder.frmGasFinder
+    ''' <summary>
+    ''' What the start wrote to ErrorLog.txt.
+    ''' </summary>
+    Public StartErrors As String
 
     ''' <summary>
     ''' Starts the form once, with no cache, searches, config or error log left from a run before.
@@ -35,6 +39,7 @@ Public Module App
                 UIThread.SetApartmentState(ApartmentState.STA)
                 UIThread.Start()
                 If Not Shown.WaitOne(60000) Then Throw New TimeoutException("The main window did not open.")
+                StartErrors = ErrorLog()
                 ' At the end of the run the window's loop ends before the runtime does.
                 AddHandler AppDomain.CurrentDomain.ProcessExit,
                     Sub()

@@ -21,7 +21,7 @@ Public Class StartTests
         Dim Rows = OnUI(Function() ChooseSites().lvwProviders.Items.Cast(Of ListViewItem)() _
                                    .Select(Function(r) r.SubItems(1).Text & "=" & r.Checked).ToArray())
         Assert.Equal(Sites.Select(Function(s) s & "=True"), Rows)
-        Assert.Equal("", ErrorLog())
+        Assert.Equal("", StartErrors)
     End Sub
 
 End Class
