@@ -115,6 +115,14 @@ Public Module App
     End Function
 
     ''' <summary>
+    ''' Raises a mouse event on a control as the user's click raises it, e.g. "OnMouseDown".
+    ''' </summary>
+    Public Sub Mouse(ByVal Target As Control, ByVal Raiser As String, ByVal Button As MouseButtons)
+        GetType(Control).GetMethod(Raiser, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+            .Invoke(Target, {New MouseEventArgs(Button, 1, 5, 5, 0)})
+    End Sub
+
+    ''' <summary>
     ''' The text of a message box: Mono's draws it from a field, with no control that holds it.
     ''' </summary>
     Public Function MessageText(ByVal Box As Form) As String

@@ -96,6 +96,26 @@ Public Class DataTests
     End Sub
 
     <Fact>
+    Public Sub TheFieldMenuRemovesTheEntryFromTheFieldThatWasRightClicked()
+        Dim Form As frmGasFinder = Main()
+        Dim Lists = OnUI(Function()
+                             Dim Zip As ComboBox = SearchForms.FindControl("txtZipCode", Form.pnlSearchForm)
+                             Dim Radius As ComboBox = SearchForms.FindControl("txtRadius", Form.pnlSearchForm)
+                             Zip.Items.Clear()
+                             Zip.Items.AddRange({"60601", "94103"})
+                             Zip.SelectedIndex = 1
+                             Radius.Items.Clear()
+                             Radius.Items.AddRange({"5", "10"})
+                             Radius.SelectedIndex = 1
+                             Mouse(Radius, "OnMouseDown", MouseButtons.Right)
+                             Assert.Same(Form.cmsFields, Radius.ContextMenuStrip)
+                             Form.tsmRemoveField.PerformClick()
+                             Return {String.Join(",", Zip.Items.Cast(Of String)()), String.Join(",", Radius.Items.Cast(Of String)())}
+                         End Function)
+        Assert.Equal({"60601,94103", "5"}, Lists)
+    End Sub
+
+    <Fact>
     Public Sub UserConfigBringsBackTheWindowAutoRunTheBrowserAndTheLastZipAndRadius()
         Dim Form As frmGasFinder = Main()
         Dim Field = Function(Name As String) SearchForms.FindControl(Name, Form.pnlSearchForm)

@@ -78,8 +78,7 @@ Public Class SearchTests
         Find("60601", "10", 0)
         Dim CloseActiveTab = Function() OnUI(Function()
                                                  ' A user's click on the x that the active tab shows.
-                                                 GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-                                                     .Invoke(Form.lblCloseTab, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+                                                 Mouse(Form.lblCloseTab, "OnMouseClick", MouseButtons.Left)
                                                  Return Form.ActiveTab & " | " & CType(Globals.CurrentBrowser().Tag, String) & " | " &
                                                         String.Join(", ", Form.pnlTabsInner.Controls.Cast(Of Control)().OrderBy(Function(c) c.Left).Select(Function(c) c.Name))
                                              End Function)
