@@ -152,20 +152,19 @@ Module Globals
     ''' The provider of that name in the current search, or Nothing where there is none.
     ''' </summary>
     Public Function FindCurrentProvider(ByVal Name As String) As Provider
-        Try
-            If CurrentProviders.Contains(Name) Then Return CurrentProviders(Name)
-        Catch ex As Exception
-            LogError(ex)
-        End Try
-        Return Nothing
+        Return FindProvider(CurrentProviders, Name)
     End Function
 
     ''' <summary>
     ''' The provider of that name among all sites, or Nothing where there is none.
     ''' </summary>
     Public Function FindGasProvider(ByVal Name As String) As Provider
+        Return FindProvider(GasProviders, Name)
+    End Function
+
+    Private Function FindProvider(ByVal Providers As Collection, ByVal Name As String) As Provider
         Try
-            If GasProviders.Contains(Name) Then Return GasProviders(Name)
+            If Providers.Contains(Name) Then Return Providers(Name)
         Catch ex As Exception
             LogError(ex)
         End Try
