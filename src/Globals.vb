@@ -54,6 +54,11 @@ Module Globals
     Public RetryLimit As Short = 0
     Public ReloadEntry As ResultCacheEntry
     Public ActiveGroup As ProviderGroup
+    ''' <summary>
+    ''' The cache entry that SearchCustom made for the search that runs; its pages are recorded
+    ''' into it.
+    ''' </summary>
+    Public ActiveEntry As ResultCacheEntry
     Public ResultsFindLocation As Point
 
     Public Sub CheckFonts()

@@ -56,9 +56,8 @@ Module MetaDocHandlers
     Private Sub WebDocumentCompleted(ByVal Browser As WebBrowser, ByVal Provider As Provider)
         Const ThisSub As String = "WebDocumentCompleted"
 
-        ' Uses the newest cache entry, at index Count. That entry must exist before any
-        ' browser finishes loading, because this line sits outside the Try.
-        Dim CacheEntry As ResultCacheEntry = ResultsCache(ResultsCache.Count)
+        ' The entry of the search that runs, also when it is a reloaded search that is not cached.
+        Dim CacheEntry As ResultCacheEntry = ActiveEntry
 
         Dim RP As WebResultPage
 

@@ -5,8 +5,8 @@ Partial Module SearchForms
 
   ''' <summary>
   ''' A text field is an editable box that keeps the terms typed in it; a combo field is a fixed
-  ''' list. Neither is sorted, because a field map picks its codes by index. The field menu acts
-  ''' on the box that was right-clicked.
+  ''' list. Neither is sorted, because a field map picks its codes by index. Only a text field
+  ''' gets the field menu, which acts on the box that was right-clicked.
   ''' </summary>
   Private Function CreateComboBox(ByVal Field As Field, ByVal IsText As Boolean) As ComboBox
 
@@ -15,9 +15,13 @@ Partial Module SearchForms
     Try
 
       With Combo
-        If IsText Then .DropDownStyle = ComboBoxStyle.DropDown Else .DropDownStyle = ComboBoxStyle.DropDownList
-        .ContextMenuStrip = frmGasFinder.cmsFields
-        AddHandler .MouseDown, AddressOf frmGasFinder.CustomSearchCboMouseDown
+        If IsText Then
+          .DropDownStyle = ComboBoxStyle.DropDown
+          .ContextMenuStrip = frmGasFinder.cmsFields
+          AddHandler .MouseDown, AddressOf frmGasFinder.CustomSearchCboMouseDown
+        Else
+          .DropDownStyle = ComboBoxStyle.DropDownList
+        End If
       End With
 
     Catch ex As Exception

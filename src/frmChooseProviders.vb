@@ -47,9 +47,10 @@ Public Class frmChooseProviders
 
     Private Sub btnDone_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDone.Click
         Try
-            ' Saving runs before hiding, so if it throws, the dialog stays open.
+            ' Saving runs before the dialog ends, so if it throws, the dialog stays open. Setting
+            ' DialogResult ends ShowDialog and enables the main window again; Hide alone does not.
             Call SaveSearchProviders()
-            Me.Hide()
+            Me.DialogResult = Windows.Forms.DialogResult.OK
         Catch ex As Exception
             Call LogError(ex, Nothing, Nothing)
         End Try

@@ -8,8 +8,8 @@ Partial Public Class frmGasFinder
     Private Sub tsmRemoveField_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmRemoveField.Click
         Dim Entry As Short = MenuCombo.SelectedIndex
         Try
-            ' Index 0 is never removed, and a missing selection (-1) does nothing.
-            If Entry > 0 Then
+            ' A missing selection (-1) does nothing.
+            If Entry > -1 Then
                 MenuCombo.Items.RemoveAt(Entry)
                 If MenuCombo.Items.Count > 0 Then
                     ' After a removal the selection moves to the entry that slid into the same
@@ -61,7 +61,7 @@ Partial Public Class frmGasFinder
                     For i = 0 To lst.lstEntries.Items.Count - 1
                         MenuCombo.Items.Add(lst.lstEntries.Items(i))
                     Next
-                    MenuCombo.SelectedIndex = lst.lstEntries.SelectedIndex + 1
+                    MenuCombo.SelectedIndex = lst.lstEntries.SelectedIndex
                 End If
                 lst = Nothing
             End If
@@ -387,6 +387,7 @@ Partial Public Class frmGasFinder
 
             ' Save Active Group
             ActiveGroup = nGroup
+            ActiveEntry = rce
 
             ' Add tabs (and FormPages) to Tab Control
             If Not ReLoad AndAlso Not rce Is Nothing Then

@@ -775,6 +775,8 @@ Partial Public Class frmGasFinder
                     pnlBrowser.Controls.Clear()
                     pProvider.Browser.Parent = pnlBrowser
                     pProvider.Browser.Dock = DockStyle.Fill
+                    ' Back and Forward follow the page that is shown.
+                    SetNavButtons(Caller)
                 End If
             End If
 

@@ -96,23 +96,40 @@ Public Class DataTests
     End Sub
 
     <Fact>
-    Public Sub TheFieldMenuRemovesTheEntryFromTheFieldThatWasRightClicked()
+    Public Sub TheFieldMenuActsOnTheTextFieldThatWasRightClickedFromItsFirstTerm()
         Dim Form As frmGasFinder = Main()
+        File.Delete(Folder & "ErrorLog.txt")
+        Dim Zip As ComboBox = Nothing
         Dim Lists = OnUI(Function()
-                             Dim Zip As ComboBox = SearchForms.FindControl("txtZipCode", Form.pnlSearchForm)
+                             Zip = SearchForms.FindControl("txtZipCode", Form.pnlSearchForm)
                              Dim Radius As ComboBox = SearchForms.FindControl("txtRadius", Form.pnlSearchForm)
                              Zip.Items.Clear()
-                             Zip.Items.AddRange({"60601", "94103"})
+                             Zip.Items.AddRange({"10001", "60601", "94103"})
                              Zip.SelectedIndex = 1
                              Radius.Items.Clear()
                              Radius.Items.AddRange({"5", "10"})
-                             Radius.SelectedIndex = 1
+                             Radius.SelectedIndex = 0
                              Mouse(Radius, "OnMouseDown", MouseButtons.Right)
                              Assert.Same(Form.cmsFields, Radius.ContextMenuStrip)
+                             ' The grade list is no history: a site's grade code is picked by its index.
+                             Assert.Null(SearchForms.FindControl("cboGrade", Form.pnlSearchForm).ContextMenuStrip)
                              Form.tsmRemoveField.PerformClick()
+                             Mouse(Zip, "OnMouseDown", MouseButtons.Right)
                              Return {String.Join(",", Zip.Items.Cast(Of String)()), String.Join(",", Radius.Items.Cast(Of String)())}
                          End Function)
-        Assert.Equal({"60601,94103", "5"}, Lists)
+        Assert.Equal({"10001,60601,94103", "10"}, Lists)
+
+        ' Edit Entries: OK selects the term chosen in the list.
+        WithDialog(Sub() Form.tsmEditFields.PerformClick(),
+                   Sub(Dialog)
+                       With CType(Dialog, frmEditEntries)
+                           .lstEntries.ClearSelected()
+                           .lstEntries.SelectedIndex = 2
+                           .btnOK.PerformClick()
+                       End With
+                   End Sub)
+        Assert.Equal("94103", OnUI(Function() Zip.Text))
+        Assert.Equal("", ErrorLog())
     End Sub
 
     <Fact>

@@ -30,7 +30,7 @@ Public Class SearchTests
 
     ''' <summary>
     ''' Types the terms into the search fields, clicks Find, and waits until every site is done
-    ''' and the form-filled site shows the page its form returned.
+    ''' and the form-filled site, where it is searched, shows the page its form returned.
     ''' </summary>
     Private Sub Find(ByVal Zip As String, ByVal Radius As String, ByVal Grade As Integer)
         OnUI(Sub()
@@ -39,7 +39,28 @@ Public Class SearchTests
                  CType(SearchForms.FindControl("cboGrade", Form.pnlSearchForm), ComboBox).SelectedIndex = Grade
                  Form.btnSearch.PerformClick()
              End Sub)
-        Assert.True(WaitFor(Function() Not Form.pnlProgress.Visible AndAlso Browser("Pump Prices").Url.AbsolutePath = "/pump/prices"), "The search did not finish.")
+        WaitForSearch()
+    End Sub
+
+    ''' <summary>
+    ''' Waits until every site is done and the form-filled site, where it is searched, shows the
+    ''' page its form returned; then stops that site's submit timer, which has nothing left to
+    ''' submit but would tick into the next search (each tick acts on the newest search).
+    ''' </summary>
+    Private Sub WaitForSearch()
+        Assert.True(WaitFor(Function() Not Form.pnlProgress.Visible AndAlso
+                                (Not Globals.CurrentProviders.Contains("Pump Prices") OrElse Browser("Pump Prices").Url.AbsolutePath = "/pump/prices")), "The search did not finish.")
+        OnUI(Sub()
+                 If Globals.ActiveGroup.Providers.Contains("Pump Prices") Then CType(Globals.ActiveGroup.Providers("Pump Prices"), ProviderGroupEntry).FormTimer.Enabled = False
+             End Sub)
+    End Sub
+
+    Private Function TabNames() As String()
+        Return OnUI(Function() Form.pnlTabsInner.Controls.Cast(Of Control)().OrderBy(Function(c) c.Left).Select(Function(c) c.Name).ToArray())
+    End Function
+
+    Private Sub ClickTab(ByVal Site As String)
+        OnUI(Sub() Mouse(Form.pnlTabsInner.Controls(Site), "OnMouseDown", MouseButtons.Left))
     End Sub
 
     <Fact>
@@ -61,7 +82,7 @@ Public Class SearchTests
         Assert.Contains("Prices on " & Date.Now.ToString("MMMM d, yyyy", Globalization.CultureInfo.InvariantCulture), PageText("Fuel Finder"))
         Assert.Equal({"Bridgeport Auto Fuel", "Lincoln Park Pump", "Wacker Petro", "Lakefront Fuel", "South Loop Station", "Loop Gas & Go"}, Stations("Pump Prices"))
 
-        Assert.Equal({"Gas Price Watch", "Pump Prices", "Fuel Finder"}, OnUI(Function() Form.pnlTabsInner.Controls.Cast(Of Control)().OrderBy(Function(c) c.Left).Select(Function(c) c.Name).ToArray()))
+        Assert.Equal({"Gas Price Watch", "Pump Prices", "Fuel Finder"}, TabNames())
         ' Each site done counts up the status, and its tooltip names the sites still waiting.
         For Done As Integer = 1 To 3
             Dim Count As String = "Finding...   " & Done & "/3 done | "
@@ -69,7 +90,7 @@ Public Class SearchTests
             Assert.Equal(3 - Done, Status.Substring(Count.Length).Split({", "}, StringSplitOptions.RemoveEmptyEntries).Length)
         Next
         Assert.Equal("60601 - 10 miles", OnUI(Function() Form.tscTargets.Text.Substring(Form.tscTargets.Text.IndexOf(" - ") + 3)))
-        Assert.Contains("#txtZipCode" & vbLf & "60601", File.ReadAllText(Folder & "GF.mem").Replace(vbCr, ""))
+        Assert.Matches("#txtZipCode(\n[^#\n]*)*\n60601\n", File.ReadAllText(Folder & "GF.mem").Replace(vbCr, ""))
         Assert.Equal("", ErrorLog())
     End Sub
 
@@ -128,8 +149,76 @@ Public Class SearchTests
 
         OnUI(Sub() Form.tsbBack.PerformClick())
         Assert.True(WaitFor(Function() Browser("Gas Price Watch").Url.ToString = Prices AndAlso Form.tsbForward.Enabled))
+        ' The buttons follow the tab that is clicked: Fuel Finder's page has no page after it.
+        ClickTab("Fuel Finder")
+        Assert.False(OnUI(Function() Form.tsbForward.Enabled))
+        ClickTab("Gas Price Watch")
+        Assert.True(OnUI(Function() Form.tsbForward.Enabled AndAlso Form.tsbBack.Enabled))
         OnUI(Sub() Form.tsbForward.PerformClick())
         Assert.True(WaitFor(Function() Browser("Gas Price Watch").Url.ToString = Station AndAlso Not Form.tsbForward.Enabled))
+        Assert.Equal("", ErrorLog())
+    End Sub
+
+    <Fact>
+    Public Sub ChooseSitesCloseLeavesTheWindowWorkingAndAFindSearchesOnlyTheCheckedSites()
+        Try
+            WithDialog(Sub() Form.tsmChooseProviders.PerformClick(),
+                       Sub(Dialog)
+                           ChooseSites().lvwProviders.Items(1).Checked = False
+                           ChooseSites().btnDone.PerformClick()
+                       End Sub)
+            Assert.True(OnUI(Function() Form.Enabled))
+            Find("94103", "10", 0)
+            Assert.Equal({"Gas Price Watch", "Fuel Finder"}, TabNames())
+            Assert.Contains("F" & vbTab & "Pump Prices", File.ReadAllText(Folder & "GF.PVD"))
+        Finally
+            OnUI(Sub()
+                     ChooseSites().Init()
+                     Data.SaveSearchProviders()
+                 End Sub)
+        End Try
+        Assert.Equal("", ErrorLog())
+    End Sub
+
+    <Fact>
+    Public Sub OpenSearchListsTheSavedSearchesRunsOneOnItsSitesWithNoRecentSearchesAndDeletesOne()
+        Dim Saved As New ResultCacheEntry("12/14/2026 9:05:00 AM") With {.Zip = "10001", .Radius = "5"}
+        For Each Site As String In {"Gas Price Watch", "Pump Prices"}
+            Saved.WebResultPages.Add(New WebResultPage(Site, ""), Site)
+        Next
+        OnUI(Sub()
+                 Globals.ResultsCache.Clear()
+                 Form.tscTargets.Items.Clear()
+                 Data.SaveResults(Globals.sSearchesPath, "Midtown", "Zip Code", Saved)
+             End Sub)
+        Dim Listed As String = Nothing
+        Dim Choose = Sub(Dialog As Form)
+                         Dim Searches As ListView = CType(Dialog, frmOpenSearch).lvwResults
+                         Dim Item = Searches.Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = "Midtown")
+                         Listed = String.Join("|", Item.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text))
+                         Searches.SelectedItems.Clear()
+                         Item.Selected = True
+                     End Sub
+        WithDialog(Sub() Form.tsmOpenSearch.PerformClick(),
+                   Sub(Dialog)
+                       Choose(Dialog)
+                       CType(Dialog, frmOpenSearch).btnOK.PerformClick()
+                   End Sub)
+        Assert.Equal("Midtown|12/14/2026 9:05:00 AM|10001|5", Listed)
+        WaitForSearch()
+        Assert.Equal({"Gas Price Watch", "Pump Prices"}, TabNames())
+        Assert.Contains("within 5 miles of 10001", PageText("Gas Price Watch"))
+        Assert.Contains("<td>Chelsea", PageText("Pump Prices"))
+        Assert.Equal("", OnUI(Function() Form.lblStatus.Text))
+        Assert.Equal(0, OnUI(Function() Globals.ResultsCache.Count))
+
+        WithDialog(Sub() Form.tsmOpenSearch.PerformClick(),
+                   Sub(Dialog)
+                       Choose(Dialog)
+                       CType(Dialog, frmOpenSearch).btnDeleteResults.PerformClick()
+                       CType(Dialog, frmOpenSearch).btnCancel.PerformClick()
+                   End Sub)
+        Assert.False(File.Exists(Folder & "Searches/Midtown.xml"))
         Assert.Equal("", ErrorLog())
     End Sub
 
