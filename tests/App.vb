@@ -94,17 +94,28 @@ Public Module App
     ''' Answer on the UI thread, then waits for Work to end.
     ''' </summary>
     Public Sub WithDialog(ByVal Work As Action, ByVal Answer As Action(Of Form))
-        Dim Running As IAsyncResult = Main().BeginInvoke(Work)
-        Assert.True(WaitFor(Function() ModalDialog() IsNot Nothing), "No dialog opened.")
-        OnUI(Sub() Answer(ModalDialog()))
+        Dim Running As IAsyncResult = Nothing
+        Dim Dialog As Form = StartDialog(Work, Running)
+        OnUI(Sub() Answer(Dialog))
         Main().EndInvoke(Running)
     End Sub
 
+    ''' <summary>
+    ''' Starts Work on the UI thread and returns the modal dialog it opens, over any dialog open
+    ''' before; Work ends when that dialog does.
+    ''' </summary>
+    Public Function StartDialog(ByVal Work As Action, ByRef Running As IAsyncResult) As Form
+        Dim Before As Form = OnUI(Function() ModalDialog())
+        Running = Main().BeginInvoke(Work)
+        Assert.True(WaitFor(Function() ModalDialog() IsNot Before), "No dialog opened.")
+        Return OnUI(Function() ModalDialog())
+    End Function
+
+    ''' <summary>
+    ''' The newest modal dialog that is shown.
+    ''' </summary>
     Private Function ModalDialog() As Form
-        For Each Form As Form In Application.OpenForms
-            If Form.Modal AndAlso Form.Visible Then Return Form
-        Next
-        Return Nothing
+        Return Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
     End Function
 
     ''' <summary>

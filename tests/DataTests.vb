@@ -168,4 +168,59 @@ Public Class DataTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ExitSavesTheRecentSearchesAndTheUserConfig()
+        Dim Form As frmGasFinder = Main()
+        Dim Recent As ResultCacheEntry = Entry("12/16/2026 8:00:00 AM", "10001", "25")
+        Try
+            OnUI(Sub()
+                     Globals.ResultsCache.Clear()
+                     Globals.ResultsCache.Add(Recent, Recent.ToString)
+                     SearchForms.FindControl("txtZipCode", Form.pnlSearchForm).Text = "10001"
+                     Globals.SaveOnExit()
+                 End Sub)
+            Assert.True(File.Exists(Folder & "Cache/" & Globals.FixFileName(Recent.ToString) & ".xml"))
+            Assert.Contains("Zip=10001", File.ReadAllText(Folder & "GF.cfg"))
+        Finally
+            OnUI(Sub() Globals.ResultsCache.Clear())
+            For Each f In Directory.GetFiles(Folder & "Cache")
+                File.Delete(f)
+            Next
+            File.Delete(Folder & "GF.cfg")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ACacheFileThatIsNoSearchIsLoggedAndShownAndTheOtherSearchesAreStillRestored()
+        Dim Form As frmGasFinder = Main()
+        File.Delete(Folder & "ErrorLog.txt")
+        Dim Good As ResultCacheEntry = Entry("12/16/2026 9:00:00 AM", "60601", "5")
+        Try
+            File.WriteAllText(Folder & "Cache/broken.xml", "not a search")
+            Dim Restored = OnUI(Function()
+                                    Globals.ResultsCache.Clear()
+                                    Form.tscTargets.Items.Clear()
+                                    Data.SaveResults(Globals.sCachePath, Globals.FixFileName(Good.ToString), Nothing, Good)
+                                    ' What ShowErr.Txt beside the exe sets at the start.
+                                    Globals.bDisplayErrors = True
+                                    Data.RestoreCache()
+                                    Assert.True(Globals.ErrorForm.Visible)
+                                    Assert.Contains("XmlException", Globals.ErrorForm.txtError.Text)
+                                    Return Form.tscTargets.Items.Cast(Of ResultCacheEntry)().Select(Function(e) e.ToString).ToArray()
+                                End Function)
+            Assert.Equal({Good.ToString}, Restored)
+            Assert.Contains("XmlException", ErrorLog())
+        Finally
+            OnUI(Sub()
+                     Globals.bDisplayErrors = False
+                     Globals.ErrorForm.Hide()
+                     Globals.ResultsCache.Clear()
+                     Form.tscTargets.Items.Clear()
+                 End Sub)
+            For Each f In Directory.GetFiles(Folder & "Cache")
+                File.Delete(f)
+            Next
+        End Try
+    End Sub
+
 End Class

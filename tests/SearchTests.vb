@@ -34,12 +34,19 @@ Public Class SearchTests
     ''' </summary>
     Private Sub Find(ByVal Zip As String, ByVal Radius As String, ByVal Grade As Integer)
         OnUI(Sub()
-                 SearchForms.FindControl("txtZipCode", Form.pnlSearchForm).Text = Zip
-                 SearchForms.FindControl("txtRadius", Form.pnlSearchForm).Text = Radius
-                 CType(SearchForms.FindControl("cboGrade", Form.pnlSearchForm), ComboBox).SelectedIndex = Grade
+                 Type(Zip, Radius, Grade)
                  Form.btnSearch.PerformClick()
              End Sub)
         WaitForSearch()
+    End Sub
+
+    ''' <summary>
+    ''' Fills in the search fields; on the UI thread.
+    ''' </summary>
+    Private Sub Type(ByVal Zip As String, ByVal Radius As String, ByVal Grade As Integer)
+        SearchForms.FindControl("txtZipCode", Form.pnlSearchForm).Text = Zip
+        SearchForms.FindControl("txtRadius", Form.pnlSearchForm).Text = Radius
+        CType(SearchForms.FindControl("cboGrade", Form.pnlSearchForm), ComboBox).SelectedIndex = Grade
     End Sub
 
     ''' <summary>
@@ -219,6 +226,93 @@ Public Class SearchTests
                        CType(Dialog, frmOpenSearch).btnCancel.PerformClick()
                    End Sub)
         Assert.False(File.Exists(Folder & "Searches/Midtown.xml"))
+        Assert.Equal("", ErrorLog())
+    End Sub
+
+    <Fact>
+    Public Sub StopFindingHidesTheProgressAndEndsTheSearchThoughItsPagesStillArrive()
+        Dim State = Function() Form.bSearching & " " & Form.pnlProgress.Visible & " " & Form.lblStatus.Text
+        Dim Sites = OnUI(Function()
+                             Type("94103", "15", 0)
+                             Form.btnSearch.PerformClick()
+                             Assert.Equal("True True Finding...", State())
+                             Form.btnStopSearch.PerformClick()
+                             Assert.Equal("False False ", State())
+                             Return Globals.CurrentProviders.Cast(Of Provider)().ToArray()
+                         End Function)
+        ' The pages still arrive, but none is counted and Pump Prices' form is not submitted.
+        Assert.True(WaitFor(Function() Sites.All(Function(p) p.Browser.ReadyState = WebBrowserReadyState.Complete)))
+        Assert.Equal("False False ", OnUI(State))
+        Assert.False(OnUI(Function() CType(Globals.ActiveGroup.Providers("Pump Prices"), ProviderGroupEntry).FormTimer.Enabled))
+        Assert.Equal("", ErrorLog())
+    End Sub
+
+    <Fact>
+    Public Sub SaveSearchRefusesAnEmptyNameAndANameInUseAndSavesTheSearchWithItsPages()
+        Find("60601", "10", 1)
+        Dim Messages As New List(Of String)
+        Dim Refused = Sub(Dialog As frmSaveSearch, Name As String)
+                          OnUI(Sub() Dialog.txtName.Text = Name)
+                          WithDialog(Sub() Dialog.btnOK.PerformClick(),
+                                     Sub(Box)
+                                         Messages.Add(MessageText(Box))
+                                         Box.Close()
+                                     End Sub)
+                      End Sub
+        Dim Running As IAsyncResult = Nothing
+        Dim Save As frmSaveSearch = StartDialog(Sub() Form.tsmSaveSearch.PerformClick(), Running)
+        Refused(Save, "  ")
+        OnUI(Sub()
+                 Save.txtName.Text = "Near home"
+                 Save.btnOK.PerformClick()
+             End Sub)
+        Form.EndInvoke(Running)
+        Dim Saved As String = File.ReadAllText(Folder & "Searches/Near home.xml")
+        Assert.Contains("<Zip>60601</Zip>", Saved)
+        Assert.Contains("<URL>http://localhost:8077/watch/prices?zip=60601&amp;radius=10&amp;grade=2</URL>", Saved)
+
+        Save = StartDialog(Sub() Form.tsmSaveSearch.PerformClick(), Running)
+        Refused(Save, "Near home")
+        OnUI(Sub() Save.btnCancel.PerformClick())
+        Form.EndInvoke(Running)
+        Assert.Equal({"The Search Results cannot be saved without a name", "That name is already in use"}, Messages)
+        File.Delete(Folder & "Searches/Near home.xml")
+        Assert.Equal("", ErrorLog())
+    End Sub
+
+    <Fact>
+    Public Sub WithAutoRunOnTheStartsTimerRunsTheSearchInTheFieldsByItself()
+        Try
+            OnUI(Sub()
+                     Globals.ResultsCache.Clear()
+                     Form.tscTargets.Items.Clear()
+                     Type("94103", "5", 3)
+                     Form.tsmAutoFind.PerformClick()
+                     ' What the start does when AutoRun is on.
+                     If Globals.bAutoFind Then Form.tmrAutoStart.Enabled = True
+                 End Sub)
+            Assert.True(WaitFor(Function() Form.tscTargets.Items.Count = 1))
+            WaitForSearch()
+            Assert.EndsWith(" - 94103 - 5 miles", OnUI(Function() Form.tscTargets.Text))
+            Assert.Contains("Diesel prices within 5 miles of 94103", PageText("Gas Price Watch"))
+            Assert.False(OnUI(Function() Form.tmrAutoStart.Enabled))
+        Finally
+            OnUI(Sub() Form.tsmAutoFind.PerformClick())
+        End Try
+        Assert.False(Globals.bAutoFind)
+        Assert.Equal("", ErrorLog())
+    End Sub
+
+    <Fact>
+    Public Sub PrintOpensThePrintDialogForTheShownPage()
+        Find("60601", "10", 0)
+        Dim Title As String = Nothing
+        WithDialog(Sub() Form.tsmPrint.PerformClick(),
+                   Sub(Dialog)
+                       Title = Dialog.Text
+                       Dialog.Close()
+                   End Sub)
+        Assert.Equal("Print", Title)
         Assert.Equal("", ErrorLog())
     End Sub
 
