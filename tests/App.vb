@@ -126,6 +126,16 @@ Public Module App
     End Function
 
     ''' <summary>
+    ''' Every site checked and kept so in GF.PVD, as the program ships.
+    ''' </summary>
+    Public Sub CheckAllSites()
+        OnUI(Sub()
+                 ChooseSites().Init()
+                 Global.GasFinder.Data.SaveSearchProviders()
+             End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Raises a mouse event on a control as the user's click raises it, e.g. "OnMouseDown".
     ''' </summary>
     Public Sub Mouse(ByVal Target As Control, ByVal Raiser As String, ByVal Button As MouseButtons)

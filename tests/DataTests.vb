@@ -13,6 +13,19 @@ Public Class DataTests
         Return Result
     End Function
 
+    ''' <summary>
+    ''' No recent searches, in the window or in Cache/.
+    ''' </summary>
+    Private Sub ForgetRecentSearches(ByVal Form As frmGasFinder)
+        OnUI(Sub()
+                 Globals.ResultsCache.Clear()
+                 Form.tscTargets.Items.Clear()
+             End Sub)
+        For Each f In Directory.GetFiles(Folder & "Cache")
+            File.Delete(f)
+        Next
+    End Sub
+
     <Fact>
     Public Sub ASavedSearchIsListedAndReadBackWithItsPages()
         Main()
@@ -56,13 +69,7 @@ Public Class DataTests
         Dim Files = Directory.GetFiles(Folder & "Cache").Select(Function(f) Path.GetFileNameWithoutExtension(f)).OrderBy(Function(f) f).ToArray()
         Assert.Equal(2, Kept.Length)
         Assert.Equal(Kept.Select(Function(k) Globals.FixFileName(k)).OrderBy(Function(f) f), Files)
-        OnUI(Sub()
-                 Globals.ResultsCache.Clear()
-                 Form.tscTargets.Items.Clear()
-             End Sub)
-        For Each f In Directory.GetFiles(Folder & "Cache")
-            File.Delete(f)
-        Next
+        ForgetRecentSearches(Form)
     End Sub
 
     <Fact>
@@ -88,10 +95,7 @@ Public Class DataTests
                           End Function)
             Assert.Equal({True, True, False}, Checks)
         Finally
-            OnUI(Sub()
-                     ChooseSites().Init()
-                     Data.SaveSearchProviders()
-                 End Sub)
+            CheckAllSites()
         End Try
     End Sub
 
@@ -182,10 +186,7 @@ Public Class DataTests
             Assert.True(File.Exists(Folder & "Cache/" & Globals.FixFileName(Recent.ToString) & ".xml"))
             Assert.Contains("Zip=10001", File.ReadAllText(Folder & "GF.cfg"))
         Finally
-            OnUI(Sub() Globals.ResultsCache.Clear())
-            For Each f In Directory.GetFiles(Folder & "Cache")
-                File.Delete(f)
-            Next
+            ForgetRecentSearches(Form)
             File.Delete(Folder & "GF.cfg")
         End Try
     End Sub
@@ -214,12 +215,8 @@ Public Class DataTests
             OnUI(Sub()
                      Globals.bDisplayErrors = False
                      Globals.ErrorForm.Hide()
-                     Globals.ResultsCache.Clear()
-                     Form.tscTargets.Items.Clear()
                  End Sub)
-            For Each f In Directory.GetFiles(Folder & "Cache")
-                File.Delete(f)
-            Next
+            ForgetRecentSearches(Form)
         End Try
     End Sub
 

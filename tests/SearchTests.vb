@@ -179,10 +179,7 @@ Public Class SearchTests
             Assert.Equal({"Gas Price Watch", "Fuel Finder"}, TabNames())
             Assert.Contains("F" & vbTab & "Pump Prices", File.ReadAllText(Folder & "GF.PVD"))
         Finally
-            OnUI(Sub()
-                     ChooseSites().Init()
-                     Data.SaveSearchProviders()
-                 End Sub)
+            CheckAllSites()
         End Try
         Assert.Equal("", ErrorLog())
     End Sub
