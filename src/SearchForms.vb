@@ -761,6 +761,7 @@ Partial Module SearchForms
 
             ElseIf UCase(CurrentProvider) = "#PROVIDER" Then
 
+              CurrentProviderName = Nothing
               ' Start collecting CurrentProvider's fields
               If Not sr.EndOfStream Then
 

@@ -22,6 +22,25 @@ Public Class StartTests
                                    .Select(Function(r) r.SubItems(1).Text & "=" & r.Checked).ToArray())
         Assert.Equal(Sites.Select(Function(s) s & "=True"), Rows)
         Assert.Equal("", StartErrors)
+
+        ' A map block for a site that GF.XML does not name is dropped, and not given to the site
+        ' before it.
+        Dim MapFile As String = Folder & "cboGrade.map"
+        Dim Shipped As String = File.ReadAllText(MapFile)
+        Dim Codes = Function(Site As String) OnUI(Function()
+                                                      SearchForms.LoadFieldMaps(Globals.CurrentSearchForm, Form.pnlSearchForm)
+                                                      Dim URL As SearchForms.URLEntry = Globals.CurrentSearchForm.Panes(1).URLs(Site)
+                                                      Return String.Join(",", CType(URL.FieldMaps("cboGrade"), Collection).Cast(Of String)())
+                                                  End Function)
+        Try
+            File.WriteAllText(MapFile, String.Join(vbLf, {"#DISPLAY", "Regular", "Plus", "#END",
+                                                          "#PROVIDER", "Gas Price Watch", "1", "2",
+                                                          "#PROVIDER", "Old Site", "r", "p", "#END"}))
+            Assert.Equal("1,2", Codes("Gas Price Watch"))
+        Finally
+            File.WriteAllText(MapFile, Shipped)
+            Codes("Gas Price Watch")
+        End Try
     End Sub
 
 End Class
