@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Closing is cancelled and the form hidden, so the same instance can be shown again; only an
-''' application exit lets it really close.
+''' application exit or the end of the Windows session lets it really close.
 ''' </summary>
 Public Class frmAbout
 
@@ -14,7 +14,7 @@ Public Class frmAbout
 
     Private Sub frmAbout_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
-            If e.CloseReason <> CloseReason.ApplicationExitCall Then
+            If e.CloseReason <> CloseReason.ApplicationExitCall AndAlso e.CloseReason <> CloseReason.WindowsShutDown Then
                 e.Cancel = True
                 Me.Hide()
             End If

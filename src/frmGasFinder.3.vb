@@ -284,11 +284,14 @@ Partial Public Class frmGasFinder
 
     Private Sub frmResults_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
-            ' Any close not caused by Application.Exit is cancelled and only minimises the window.
-            ' Actual exit goes through the Exit handlers, which call End.
-            If Not e.CloseReason = CloseReason.ApplicationExitCall Then
+            ' Any close not caused by Application.Exit or the end of the Windows session is cancelled
+            ' and only minimises the window. Actual exit goes through the Exit handlers, which call
+            ' End; the session's end saves as they do and lets the window close.
+            If Not e.CloseReason = CloseReason.ApplicationExitCall AndAlso Not e.CloseReason = CloseReason.WindowsShutDown Then
                 e.Cancel = True
                 Me.WindowState = FormWindowState.Minimized
+            ElseIf e.CloseReason = CloseReason.WindowsShutDown Then
+                SaveOnExit()
             End If
         Catch ex As Exception
             LogError(ex, Nothing, Nothing)

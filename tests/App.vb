@@ -139,8 +139,14 @@ Public Module App
     ''' Raises a mouse event on a control as the user's click raises it, e.g. "OnMouseDown".
     ''' </summary>
     Public Sub Mouse(ByVal Target As Control, ByVal Raiser As String, ByVal Button As MouseButtons)
-        GetType(Control).GetMethod(Raiser, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
-            .Invoke(Target, {New MouseEventArgs(Button, 1, 5, 5, 0)})
+        Raise(Target, Raiser, New MouseEventArgs(Button, 1, 5, 5, 0))
+    End Sub
+
+    ''' <summary>
+    ''' Raises an event as Windows or a timer raises it, e.g. "OnFormClosing" or "OnTick".
+    ''' </summary>
+    Public Sub Raise(ByVal Target As Object, ByVal Raiser As String, ByVal Args As EventArgs)
+        Target.GetType().GetMethod(Raiser, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Target, {Args})
     End Sub
 
     ''' <summary>
