@@ -611,12 +611,12 @@ Partial Public Class frmGasFinder
 
         Try
             TopMost = True
+            tmrTopMostEnd.Enabled = True
 
             ' Only absolute http or https URLs reach Process.Start, which hands them to the
             ' shell's registered handler.
             If URL <> Nothing AndAlso IsWebUrl(URL) Then
                 System.Diagnostics.Process.Start(URL)
-                tmrTopMostEnd.Enabled = True
             End If
 
         Catch ex As Exception
@@ -634,11 +634,11 @@ Partial Public Class frmGasFinder
 
         Try
             TopMost = True
+            tmrTopMostEnd.Enabled = True
 
             If URL <> Nothing Then
                 ' Embedded double quotes become %22 so the URL stays a single quoted argument.
                 System.Diagnostics.Process.Start("firefox.exe", "-new-tab """ & URL.Replace("""", "%22") & """")
-                tmrTopMostEnd.Enabled = True
             End If
 
         Catch ex As Exception
@@ -651,11 +651,11 @@ Partial Public Class frmGasFinder
 
         Try
             TopMost = True
+            tmrTopMostEnd.Enabled = True
 
             If URL <> Nothing Then
                 ' opera.exe is expected under the Opera folder in Program Files.
                 System.Diagnostics.Process.Start(Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles) & "\Opera\opera.exe", "-newpage """ & URL.Replace("""", "%22") & """")
-                tmrTopMostEnd.Enabled = True
             End If
 
         Catch ex As Exception

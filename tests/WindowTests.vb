@@ -19,6 +19,24 @@ Public Class WindowTests
                                    End Function)
         Assert.Contains("GasFinder looks up gas prices near a zip code", Shown)
         Assert.Contains("Pump Prices: http://localhost:8077/pump/", Shown)
+
+        ' A link keeps the window on top while the outside browser opens (here it cannot start),
+        ' and only for a while.
+        OnUI(Sub() Raise(Global.GasFinder.My.MyProject.Forms.frmAbout.rtfAbout, "OnLinkClicked", New LinkClickedEventArgs("http://localhost:8077/pump/")))
+        Assert.True(OnUI(Function() Form.TopMost))
+        Assert.True(WaitFor(Function() Not Form.TopMost, 5), "The window stayed on top.")
+
+        ' Closing only hides the box, but it lets the Windows session end.
+        Dim Close = Function(Reason As CloseReason) OnUI(Function()
+                                                             Dim About As frmAbout = Global.GasFinder.My.MyProject.Forms.frmAbout
+                                                             Dim Closing As New FormClosingEventArgs(Reason, False)
+                                                             About.Show()
+                                                             Raise(About, "OnFormClosing", Closing)
+                                                             Return Closing.Cancel & " " & About.Visible
+                                                         End Function)
+        Assert.Equal("True False", Close(CloseReason.UserClosing))
+        Assert.Equal("False True", Close(CloseReason.WindowsShutDown))
+        OnUI(Sub() Global.GasFinder.My.MyProject.Forms.frmAbout.Hide())
     End Sub
 
     <Fact>
