@@ -714,6 +714,9 @@ Partial Public Class frmGasFinder
         Try
             ' AllTabs.Clear, to wipe out old Tabs
             If Not ActiveGroup Is Nothing AndAlso Not ActiveGroup.Providers Is Nothing Then
+                For Each OldTab As Tab In AllTabs
+                    OldTab.ToolTip.Dispose()
+                Next
                 AllTabs.Clear()
                 For Each pgEntry In ActiveGroup.Providers
                     AllTabs.Add(New Tab(pgEntry.ProviderName, pgEntry.ProviderName), pgEntry.ProviderName)

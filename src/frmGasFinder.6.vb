@@ -16,7 +16,8 @@ Partial Public Class frmGasFinder
                     ' The active tab keeps its look when the pointer leaves it.
                     If SelectedTab.Name <> ActiveTab Then PaintTab(SelectedTab, False, False)
                     ' A new ToolTip is attached on each leave, carrying the full tab text on the
-                    ' tab's first child control.
+                    ' tab's first child control; the one before it is disposed.
+                    SelectedTab.ToolTip.Dispose()
                     SelectedTab.ToolTip = Nothing
                     SelectedTab.ToolTip = New ToolTip
                     SelectedTab.ToolTip.SetToolTip(SelectedTab.Panel.Controls(0), SelectedTab.Text)
@@ -247,6 +248,10 @@ Partial Public Class frmGasFinder
         Dim TextGraphics As System.Drawing.Graphics = pnlScrollListInner.CreateGraphics
 
         Try
+            ' Disposing a label also takes it out of the list.
+            Do While pnlScrollListInner.Controls.Count > 0
+                pnlScrollListInner.Controls(0).Dispose()
+            Loop
             pnlScrollListInner.Controls.Clear()
             pnlScrollListInner.Height = 0
             For TabNumber As Short = 1 To AllTabs.Count
@@ -437,8 +442,8 @@ Partial Public Class frmGasFinder
 
         Try
             With pnlScrollListOuter
-                OuterPanelLoc = .PointToScreen(New System.Drawing.Point(.Left, .Top))
-                OuterPanelSiz = .PointToScreen(New System.Drawing.Point(.Left + .Width, .Top + .Height))
+                OuterPanelLoc = .PointToScreen(New System.Drawing.Point(0, 0))
+                OuterPanelSiz = .PointToScreen(New System.Drawing.Point(.Width, .Height))
             End With
             With System.Windows.Forms.Cursor.Position
                 ' The list closes only once the pointer is outside the outer panel's bounds. While

@@ -48,6 +48,7 @@ Partial Public Class frmGasFinder
                 ' vertically over the tab height, so the width of the gradient rectangle has no
                 ' effect.
                 g.FillRectangle(br1, 1, 1, r - 1, Tab.Panel.Height - 2)
+                br1.Dispose()
 
                 ' The list and scroll tabs are drawn with OuterTabFont. Their active and inactive
                 ' texts are the same glyph.
@@ -61,10 +62,12 @@ Partial Public Class frmGasFinder
                     Dim r2 As Rectangle = New Rectangle(0, 0, Me.Width - 2, Tab.Panel.Height)
                     Dim br2 As LinearGradientBrush = New LinearGradientBrush(r2, Color.White, DarkBlue, LinearGradientMode.Vertical)
                     g.FillRectangle(br2, 1, 1, r - 1, Tab.Panel.Height - 2)
+                    br2.Dispose()
                 Else
                     Dim r3 As Rectangle = New Rectangle(0, 0, Me.Width - 2, Tab.Panel.Height)
                     Dim br3 As LinearGradientBrush = New LinearGradientBrush(r3, Color.White, Color.Silver, LinearGradientMode.Vertical)
                     g.FillRectangle(br3, 1, 1, r - 1, Tab.Panel.Height - 2)
+                    br3.Dispose()
                 End If
 
                 If Tab.Name = ScrollLeftName Or Tab.Name = ScrollRightName Or Tab.Name = ListName Then
@@ -136,6 +139,14 @@ Partial Public Class frmGasFinder
         gr = pnlTabsInner.CreateGraphics
 
         Try
+            ' The old tabs are disposed with their bitmaps and tooltips. The close button is taken
+            ' out of the active one first; PaintTab puts it in the new active tab.
+            For Each OldTab As Tab In InnerTabs
+                If pnlCloseTab.Parent Is OldTab.Panel Then pnlCloseTab.Parent = Nothing
+                OldTab.ToolTip.Dispose()
+                CType(OldTab.Panel.Controls(OldTab.Panel.Controls.Count - 1), PictureBox).Image.Dispose()
+                OldTab.Panel.Dispose()
+            Next
             InnerTabs.Clear()
             pnlTabsInner.Controls.Clear()
 
@@ -299,7 +310,8 @@ Partial Public Class frmGasFinder
     Private Sub MakeTabBar()
 
         Dim pb As New PictureBox
-        ' A new picture box and bitmap, sized to the bar as it is now, are added on each call.
+        ' A new picture box and bitmap, sized to the bar as it is now, replace the old ones on
+        ' each call.
         Dim b As New Bitmap(pnlTabBar.Width, pnlTabBar.Height, Imaging.PixelFormat.Format32bppRgb)
         Dim g As Graphics = Graphics.FromImage(b)
 
@@ -315,9 +327,15 @@ Partial Public Class frmGasFinder
             g.FillRectangle(br, 1, 1, pnlTabBar.Width, pnlTabBar.Height)
             g.DrawLine(Pens.Gray, 0, 0, pnlTabBar.Width, 0)
             g.DrawLine(Pens.Gray, 0, pnlTabBar.Height - 1, pnlTabBar.Width, pnlTabBar.Height - 1)
+            br.Dispose()
+            g.Dispose()
 
             pb.Image = b
             pnlTabBar.BringToFront()
+            Do While pnlTabBar.Controls.Count > 0
+                CType(pnlTabBar.Controls(0), PictureBox).Image.Dispose()
+                pnlTabBar.Controls(0).Dispose()
+            Loop
             pnlTabBar.Controls.Add(pb)
 
         Catch ex As Exception

@@ -104,6 +104,7 @@ Public Class SearchTests
     <Fact>
     Public Sub ClosingTheActiveTabMakesTheTabInItsPlaceActiveAndShowsItsPage()
         Find("60601", "10", 0)
+        Dim Before As Control() = OnUI(Function() Form.pnlTabsInner.Controls.Cast(Of Control)().ToArray())
         Dim CloseActiveTab = Function() OnUI(Function()
                                                  ' A user's click on the x that the active tab shows.
                                                  Mouse(Form.lblCloseTab, "OnMouseClick", MouseButtons.Left)
@@ -111,7 +112,47 @@ Public Class SearchTests
                                                         String.Join(", ", Form.pnlTabsInner.Controls.Cast(Of Control)().OrderBy(Function(c) c.Left).Select(Function(c) c.Name))
                                              End Function)
         Assert.Equal("Pump Prices | Pump Prices | Pump Prices, Fuel Finder", CloseActiveTab())
+        ' The tabs laid out before are disposed, and the x lives on in the new active tab.
+        Assert.True(Before.All(Function(c) c.IsDisposed))
         Assert.Equal("Fuel Finder | Fuel Finder | Fuel Finder", CloseActiveTab())
+        Assert.Equal("", ErrorLog())
+    End Sub
+
+    <Fact>
+    Public Sub TheTabListStaysOpenWhileThePointerIsInItAndSwitchesToTheClickedTab()
+        Find("94103", "10", 0)
+        ' Leaving a tab gives it a new tooltip with the tab's text, and disposes the one before.
+        Dim Leave = Function() OnUI(Function()
+                                        Mouse(Form.pnlTabsInner.Controls("Fuel Finder"), "OnMouseLeave", MouseButtons.None)
+                                        Dim Tabs As Collection = GetType(frmGasFinder).GetField("InnerTabs", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Form)
+                                        Return CType(Tabs(3).GetType().GetField("ToolTip").GetValue(Tabs(3)), ToolTip)
+                                    End Function)
+        Dim First As ToolTip = Leave()
+        Dim Disposed As Boolean = False
+        AddHandler First.Disposed, Sub() Disposed = True
+        Assert.Equal("Fuel Finder", OnUI(Function() Leave().GetToolTip(Form.pnlTabsInner.Controls("Fuel Finder").Controls(0))))
+        Assert.True(Disposed)
+
+        Dim List As Panel = Form.pnlScrollListOuter
+        Dim PointAt = Sub(X As Integer, Y As Integer)
+                          OnUI(Sub()
+                                   Cursor.Position = List.PointToScreen(New Drawing.Point(X, Y))
+                                   Raise(Form.tmrCloseTabList, "OnTick", EventArgs.Empty)
+                               End Sub)
+                      End Sub
+        OnUI(Sub() Mouse(Form.pnlTabsOuter.Controls("List"), "OnMouseDown", MouseButtons.Left))
+        Assert.Equal({" Gas Price Watch", " Pump Prices", " Fuel Finder"}, OnUI(Function() Form.pnlScrollListInner.Controls.Cast(Of Control)().Select(Function(c) c.Text).ToArray()))
+        PointAt(2, 2)
+        Assert.True(OnUI(Function() List.Visible), "The list closed with the pointer in it.")
+        PointAt(2, OnUI(Function() List.Height) + 5)
+        Assert.False(OnUI(Function() List.Visible), "The list stayed open with the pointer below it.")
+
+        OnUI(Sub()
+                 Mouse(Form.pnlTabsOuter.Controls("List"), "OnMouseDown", MouseButtons.Left)
+                 Mouse(Form.pnlScrollListInner.Controls(1), "OnMouseClick", MouseButtons.Left)
+             End Sub)
+        Assert.Equal("Pump Prices | Pump Prices", OnUI(Function() Form.ActiveTab & " | " & CType(Globals.CurrentBrowser().Tag, String)))
+        Assert.False(OnUI(Function() List.Visible))
         Assert.Equal("", ErrorLog())
     End Sub
 
