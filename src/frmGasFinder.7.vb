@@ -177,9 +177,9 @@ Partial Public Class frmGasFinder
                     ' the scroll-left tab (20 px), and stops before the 20 px scroll-right tab.
                     Width -= 40
                     Left = 50
-                    ' CShort rounds to the nearest value rather than truncating. Example: 460 / 80
-                    ' = 5.75 becomes 6, so each tab gets 76 px, which is below MinTabWidth.
-                    VisibleTabCount = CShort(Width / MinTabWidth)
+                    ' Whole tabs only, so no tab is narrower than MinTabWidth. Example: 460 \ 80 = 5,
+                    ' so each tab gets 92 px.
+                    VisibleTabCount = Width \ MinTabWidth
                     If VisibleTabCount > AllTabs.Count Then
                         VisibleTabCount = AllTabs.Count
                     End If
@@ -190,9 +190,13 @@ Partial Public Class frmGasFinder
 
                     TabWidth = CShort(Width / VisibleTabCount)
 
-                    ' FirstTab keeps the scroll position from the previous layout. LastTab can run
-                    ' past the end of AllTabs, which is why the loop clamps it with Min.
+                    ' FirstTab keeps the scroll position from the previous layout, slid left while
+                    ' LastTab runs past the end of AllTabs, as a list click slides it.
                     LastTab = FirstTab + VisibleTabCount - 1
+                    Do While FirstTab > 1 And LastTab > AllTabs.Count
+                        FirstTab = FirstTab - 1
+                        LastTab = LastTab - 1
+                    Loop
 
                 End If
 
