@@ -215,6 +215,7 @@ Module Globals
                 For Each File In FileInfo
                     File.Delete()
                 Next
+                ClearFolder = True
             End If
         Catch ex As Exception
             LogError(ex)
@@ -252,8 +253,8 @@ Module Globals
         End Try
     End Sub
 
-    Declare Function OpenIcon Lib "user32" (ByVal hwnd As Long) As Long
-    Declare Function SetForegroundWindow Lib "user32" (ByVal hwnd As Long) As Long
+    Declare Function OpenIcon Lib "user32" (ByVal hwnd As Integer) As Integer
+    Declare Function SetForegroundWindow Lib "user32" (ByVal hwnd As Integer) As Integer
 
     ' Subrutina que activa la Aplicación anterior encontrada
     Public Sub ActivatePrevInstance(ByVal argStrAppToFind As String)
@@ -570,6 +571,7 @@ Module Globals
             ' Name means the font is missing.
             fontTest = New Font(FontName, 16, FontStyle.Regular)
             sFontTested = UCase(fontTest.Name)
+            fontTest.Dispose()
             Return sFontTested = UCase(FontName)
         Catch ex As Exception
             Return False

@@ -263,7 +263,7 @@ Partial Public Class frmGasFinder
                             CBO = c
                             CBO.Items.Clear()
                         End If
-                    ElseIf Len(Term) > 1 And Not CBO Is Nothing Then
+                    ElseIf Len(Term) > 0 And Not CBO Is Nothing Then
                         If Not InCbo(CBO, Trim$(Term)) Then
                             CBO.Items.Add(Trim$(Term))
                         End If
