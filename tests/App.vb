@@ -143,6 +143,15 @@ Public Module App
     End Sub
 
     ''' <summary>
+    ''' Asks a form to close as Windows asks it, for Reason; True when the form cancels.
+    ''' </summary>
+    Public Function CloseCancelled(ByVal Target As Form, ByVal Reason As CloseReason) As Boolean
+        Dim Closing As New FormClosingEventArgs(Reason, False)
+        Raise(Target, "OnFormClosing", Closing)
+        Return Closing.Cancel
+    End Function
+
+    ''' <summary>
     ''' Raises an event as Windows or a timer raises it, e.g. "OnFormClosing" or "OnTick".
     ''' </summary>
     Public Sub Raise(ByVal Target As Object, ByVal Raiser As String, ByVal Args As EventArgs)

@@ -189,14 +189,9 @@ Public Class DataTests
             ' Closing the window only minimises it; the end of the Windows session saves as Exit
             ' does and lets it close.
             ' (With no window manager here, the minimised state does not hold.)
-            Dim Cancelled = Function(Reason As CloseReason) OnUI(Function()
-                                                                     Dim Closing As New FormClosingEventArgs(Reason, False)
-                                                                     Raise(Form, "OnFormClosing", Closing)
-                                                                     Return Closing.Cancel
-                                                                 End Function)
-            Assert.True(Cancelled(CloseReason.UserClosing))
+            Assert.True(OnUI(Function() CloseCancelled(Form, CloseReason.UserClosing)))
             File.Delete(Folder & "GF.cfg")
-            Assert.False(Cancelled(CloseReason.WindowsShutDown))
+            Assert.False(OnUI(Function() CloseCancelled(Form, CloseReason.WindowsShutDown)))
             Assert.Contains("Zip=10001", File.ReadAllText(Folder & "GF.cfg"))
         Finally
             ForgetRecentSearches(Form)

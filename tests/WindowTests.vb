@@ -29,10 +29,8 @@ Public Class WindowTests
         ' Closing only hides the box, but it lets the Windows session end.
         Dim Close = Function(Reason As CloseReason) OnUI(Function()
                                                              Dim About As frmAbout = Global.GasFinder.My.MyProject.Forms.frmAbout
-                                                             Dim Closing As New FormClosingEventArgs(Reason, False)
                                                              About.Show()
-                                                             Raise(About, "OnFormClosing", Closing)
-                                                             Return Closing.Cancel & " " & About.Visible
+                                                             Return CloseCancelled(About, Reason) & " " & About.Visible
                                                          End Function)
         Assert.Equal("True False", Close(CloseReason.UserClosing))
         Assert.Equal("False True", Close(CloseReason.WindowsShutDown))
