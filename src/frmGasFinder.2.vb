@@ -1,4 +1,0 @@
-Partial Public Class frmGasFinder
-    Inherits System.Windows.Forms.Form
-
-End Class
