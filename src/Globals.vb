@@ -258,7 +258,7 @@ Module Globals
 
     ' Subrutina que activa la Aplicación anterior encontrada
     Public Sub ActivatePrevInstance(ByVal argStrAppToFind As String)
-        Dim ProccessID As IntPtr
+        Dim WindowHandle As IntPtr
         Dim PrevHndl As Long
         Dim AppProcess As New Process
         Dim AppName As String
@@ -269,10 +269,10 @@ Module Globals
             For Each AppProcess In Process.GetProcesses
                 AppName = AppProcess.MainWindowTitle
                 If AppName = argStrAppToFind Then
-                    ProccessID = AppProcess.MainWindowHandle
+                    WindowHandle = AppProcess.MainWindowHandle
                     ' ToInt32 throws OverflowException if the handle does not fit in 32 bits; the
                     ' catch then logs it and this process keeps running.
-                    PrevHndl = ProccessID.ToInt32
+                    PrevHndl = WindowHandle.ToInt32
                     Exit For
                 End If
             Next

@@ -715,7 +715,7 @@ Partial Module SearchForms
 
   Private Sub ReadMapFile(ByVal Pane As SearchForms.Pane, ByVal FieldName As String, ByVal MapFile As String, ByVal FieldCombo As ComboBox)
 
-    Dim CurrentProvider As String
+    Dim MapLine As String
     Dim ProviderFields As Collection = Nothing
     Dim CurrentProviderName As String = Nothing
 
@@ -723,55 +723,55 @@ Partial Module SearchForms
 
       Dim sr As New StreamReader(MapFile)
 
-      CurrentProvider = Trim(sr.ReadLine)
+      MapLine = Trim(sr.ReadLine)
 
       ' The map file is read in two parts: lines up to #DISPLAY are skipped, the lines from there
       ' to #END fill the drop-down, and the rest holds #PROVIDER blocks. Each #PROVIDER line is
       ' followed by a URL name, and the lines after it are that site's codes.
-      While Not sr.EndOfStream And Not UCase(CurrentProvider) = "#DISPLAY"
+      While Not sr.EndOfStream And Not UCase(MapLine) = "#DISPLAY"
 
-        CurrentProvider = Trim(sr.ReadLine)
+        MapLine = Trim(sr.ReadLine)
 
       End While
 
       If Not sr.EndOfStream Then
 
-        CurrentProvider = Trim(sr.ReadLine)
+        MapLine = Trim(sr.ReadLine)
 
-        While Not sr.EndOfStream And Not UCase(CurrentProvider) = "#END"
+        While Not sr.EndOfStream And Not UCase(MapLine) = "#END"
 
           ' Only lines longer than one character that don't start with "#" become drop-down items.
-          If Len(CurrentProvider) > 1 AndAlso Not Left(CurrentProvider, 1) = "#" Then FieldCombo.Items.Add(CurrentProvider)
+          If Len(MapLine) > 1 AndAlso Not Left(MapLine, 1) = "#" Then FieldCombo.Items.Add(MapLine)
 
-          CurrentProvider = Trim(sr.ReadLine)
+          MapLine = Trim(sr.ReadLine)
 
         End While
 
         While Not sr.EndOfStream
 
-          CurrentProvider = Trim(sr.ReadLine)
+          MapLine = Trim(sr.ReadLine)
 
-          If Len(CurrentProvider) > 0 AndAlso Left(CurrentProvider, 1) = "#" Then
+          If Len(MapLine) > 0 AndAlso Left(MapLine, 1) = "#" Then
 
             ' Comment or end of section
-            If UCase(CurrentProvider) = "#END" Then
+            If UCase(MapLine) = "#END" Then
 
               ' End of section
               CurrentProviderName = Nothing
 
-            ElseIf UCase(CurrentProvider) = "#PROVIDER" Then
+            ElseIf UCase(MapLine) = "#PROVIDER" Then
 
               CurrentProviderName = Nothing
-              ' Start collecting CurrentProvider's fields
+              ' Start collecting the named provider's fields
               If Not sr.EndOfStream Then
 
-                CurrentProvider = Trim(sr.ReadLine)
+                MapLine = Trim(sr.ReadLine)
 
                 ' The name must match a key in Pane.URLs; otherwise the lines that follow are
                 ' dropped until the next #PROVIDER.
-                If Not sr.EndOfStream And Not CurrentProvider = vbNullString AndAlso Pane.URLs.Contains(CurrentProvider) Then
+                If Not sr.EndOfStream And Not MapLine = vbNullString AndAlso Pane.URLs.Contains(MapLine) Then
 
-                  CurrentProviderName = CurrentProvider
+                  CurrentProviderName = MapLine
 
                 End If
 
@@ -790,7 +790,7 @@ Partial Module SearchForms
               ' This lookup relies on LoadFieldMaps having added an empty collection under this
               ' field name for every URL; without it Item throws.
               ProviderFields = CType(URL.FieldMaps.Item(FieldName), Collection)
-              ProviderFields.Add(CurrentProvider)
+              ProviderFields.Add(MapLine)
 
             End If
 

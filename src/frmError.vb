@@ -1,10 +1,10 @@
 Public Class frmError
     Private bMoving As Boolean = False
-    Private xSstart, yStart As Int16, LeftStart, TopStart As Int16
+    Private xStart, yStart As Int16, LeftStart, TopStart As Int16
 
 
     'Hide if ESC Key Pressed
-    Private Sub frmDelete_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub frmError_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
         If e.KeyCode = Keys.Escape Then
             Me.Hide()
@@ -15,7 +15,7 @@ Public Class frmError
     Private Sub pnlHeader_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlHeader.MouseDown
         'Get current mouse position and Form.Left and Form.Top at time of MouseDown
 
-        xSstart = MousePosition.X
+        xStart = MousePosition.X
         ' MousePosition is in screen coordinates, unlike e.X, so it stays valid while the form
         ' moves under the cursor.
         yStart = MousePosition.Y
@@ -40,7 +40,7 @@ Public Class frmError
         If bMoving Then
             ' The new position is the start position plus the mouse travel, e.g. Left 100, pressed
             ' at X 150, now at 170 gives 100 - (150 - 170) = 120.
-            Me.Left = LeftStart - (xSstart - MousePosition.X)
+            Me.Left = LeftStart - (xStart - MousePosition.X)
             Me.Top = TopStart - (yStart - MousePosition.Y)
         End If
     End Sub
@@ -51,7 +51,7 @@ Public Class frmError
     ''' grabbed by its text.
     ''' </summary>
     Private Sub lblHeader_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lblHeader.MouseDown
-        xSstart = MousePosition.X
+        xStart = MousePosition.X
         yStart = MousePosition.Y
         LeftStart = Me.Left
         TopStart = Me.Top
@@ -60,7 +60,7 @@ Public Class frmError
 
     Private Sub lblHeader_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lblHeader.MouseMove
         If bMoving Then
-            Me.Left = LeftStart - (xSstart - MousePosition.X)
+            Me.Left = LeftStart - (xStart - MousePosition.X)
             Me.Top = TopStart - (yStart - MousePosition.Y)
         End If
     End Sub

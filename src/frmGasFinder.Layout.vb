@@ -273,7 +273,7 @@ Partial Public Class frmGasFinder
                 ' picture box covers the whole panel, so either one may receive the mouse.
                 AddHandler .MouseEnter, AddressOf TabPanelMouseEnter
                 AddHandler .MouseLeave, AddressOf TabPanelMouseLeave
-                AddHandler .MouseDown, AddressOf TabPaneMouseDown
+                AddHandler .MouseDown, AddressOf TabPanelMouseDown
 
             End With
 
@@ -285,7 +285,7 @@ Partial Public Class frmGasFinder
 
                 AddHandler .MouseEnter, AddressOf TabPanelMouseEnter
                 AddHandler .MouseLeave, AddressOf TabPanelMouseLeave
-                AddHandler .MouseDown, AddressOf TabPaneMouseDown
+                AddHandler .MouseDown, AddressOf TabPanelMouseDown
 
             End With
 
@@ -634,7 +634,7 @@ Partial Public Class frmGasFinder
         bMoving = False
     End Sub
 
-    Private Sub pbBottom_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlResizer.MouseDown
+    Private Sub ResizerMouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlResizer.MouseDown
 
         Try
             xResStart = Control.MousePosition.X
@@ -647,7 +647,7 @@ Partial Public Class frmGasFinder
         End Try
     End Sub
 
-    Private Sub pbBottom_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlResizer.MouseMove
+    Private Sub ResizerMouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlResizer.MouseMove
         Try
             If bResizing Then
                 If e.Button = MouseButtons.None Then

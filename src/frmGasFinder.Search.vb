@@ -551,7 +551,7 @@ Partial Public Class frmGasFinder
     End Sub
 
     Private Function ReplaceConditionals(ByVal URLEntry As SearchForms.URLEntry) As String
-        Dim URL As String, Index As Short, EndIndex As Short, Old As String, New_Renamed As String
+        Dim URL As String, Index As Short, EndIndex As Short, Old As String, Inner As String
         Dim Change As String
         Dim Rules() As String
 
@@ -567,14 +567,14 @@ Partial Public Class frmGasFinder
                 If EndIndex <= Index Then Return URL
 
                 Old = Mid(URL, Index, EndIndex - Index + 1)
-                New_Renamed = Mid(Old, 5, Len(Old) - 5)
+                Inner = Mid(Old, 5, Len(Old) - 5)
                 ' Index is reused here as the position of "|" within the inner text. A marker
                 ' without "|" stops all further expansion.
-                Index = InStr(New_Renamed, "|")
+                Index = InStr(Inner, "|")
                 If Index < 1 Then Return URL
-                Change = Strings.Right(New_Renamed, Len(New_Renamed) - Index)
-                New_Renamed = Strings.Left(New_Renamed, Index - 1)
-                Rules = New_Renamed.Split("~"c)
+                Change = Strings.Right(Inner, Len(Inner) - Index)
+                Inner = Strings.Left(Inner, Index - 1)
+                Rules = Inner.Split("~"c)
                 If RulesPass(Rules, URLEntry) Then
                     ' Replace swaps every identical copy of this marker at once. A marker whose
                     ' rules fail is removed entirely.

@@ -3,7 +3,7 @@ Imports System.IO
 Partial Public Class frmGasFinder
     Inherits System.Windows.Forms.Form
 
-    Private Sub frmResults_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmGasFinder_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             CheckFonts()
 
@@ -221,13 +221,13 @@ Partial Public Class frmGasFinder
         Try
             ' The previous bitmaps are disposed before being replaced, because this runs more than
             ' once during start-up.
-            If Not i1 Is Nothing Then i1.Dispose()
-            i1 = New Bitmap(Me.Width, pnlTop.Height, Imaging.PixelFormat.Format32bppRgb)
-            pbTop.Image = i1
+            If Not TopImage Is Nothing Then TopImage.Dispose()
+            TopImage = New Bitmap(Me.Width, pnlTop.Height, Imaging.PixelFormat.Format32bppRgb)
+            pbTop.Image = TopImage
 
-            If Not i2 Is Nothing Then i2.Dispose()
-            i2 = New Bitmap(pnlBottom.Width, pnlBottom.Height, Imaging.PixelFormat.Format32bppRgb)
-            pbBottom.Image = i2
+            If Not BottomImage Is Nothing Then BottomImage.Dispose()
+            BottomImage = New Bitmap(pnlBottom.Width, pnlBottom.Height, Imaging.PixelFormat.Format32bppRgb)
+            pbBottom.Image = BottomImage
 
             PaintTop(pbTop, 166, "GasFinder")
             PaintImageUpper(DirectCast(mnuMain.BackgroundImage, Bitmap))
@@ -282,7 +282,7 @@ Partial Public Class frmGasFinder
         End Try
     End Sub
 
-    Private Sub frmResults_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmGasFinder_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
             ' Any close not caused by Application.Exit or the end of the Windows session is cancelled
             ' and only minimises the window. Actual exit goes through the Exit handlers, which call
@@ -298,7 +298,7 @@ Partial Public Class frmGasFinder
         End Try
     End Sub
 
-    Private Sub frmResults_ResizeBegin(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeBegin
+    Private Sub frmGasFinder_ResizeBegin(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeBegin
         Try
             LastWidth = Me.Width
             LastHeight = Me.Height

@@ -36,7 +36,7 @@ Partial Public Class frmGasFinder
 
     End Sub
 
-    Private Sub TabPaneMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TabPanelMouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
 
         Try
             Dim SelectedTab As frmGasFinder.Tab = FindTab(sender.tag)
@@ -438,17 +438,17 @@ Partial Public Class frmGasFinder
     Private Sub tmrCloseTabList_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrCloseTabList.Tick
 
         Dim OuterPanelLoc As System.Drawing.Point = New System.Drawing.Point
-        Dim OuterPanelSiz As System.Drawing.Point = New System.Drawing.Point
+        Dim OuterPanelEnd As System.Drawing.Point = New System.Drawing.Point
 
         Try
             With pnlScrollListOuter
                 OuterPanelLoc = .PointToScreen(New System.Drawing.Point(0, 0))
-                OuterPanelSiz = .PointToScreen(New System.Drawing.Point(.Width, .Height))
+                OuterPanelEnd = .PointToScreen(New System.Drawing.Point(.Width, .Height))
             End With
             With System.Windows.Forms.Cursor.Position
                 ' The list closes only once the pointer is outside the outer panel's bounds. While
                 ' it stays inside, the timer keeps ticking.
-                If .X < OuterPanelLoc.X Or .X > OuterPanelSiz.X Or .Y < OuterPanelLoc.Y Or .Y > OuterPanelSiz.Y Then
+                If .X < OuterPanelLoc.X Or .X > OuterPanelEnd.X Or .Y < OuterPanelLoc.Y Or .Y > OuterPanelEnd.Y Then
                     tmrCloseTabList.Enabled = False
                     pnlScrollListOuter.Visible = False
                 End If

@@ -36,8 +36,8 @@ Partial Public Class frmGasFinder
     Private WidthResStart As Short
     Private HeightResStart As Short
     Private bButtonNav As Boolean = False
-    Private i1 As System.Drawing.Bitmap
-    Private i2 As System.Drawing.Bitmap
+    Private TopImage As System.Drawing.Bitmap
+    Private BottomImage As System.Drawing.Bitmap
     Private iCurWorker As Short
     ''' <summary>
     ''' FromArgb with three arguments gives a fully opaque colour, with alpha 255.

@@ -4,7 +4,7 @@ Partial Public Class frmOpenSearch
     ''' KeyPreview is set, so Enter reaches the form before the focused control; SuppressKeyPress
     ''' stops that control from also acting on it.
     ''' </summary>
-    Private Sub frmOpenResults_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub frmOpenSearch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Try
             Select Case e.KeyCode
                 Case Keys.Enter

@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 
 Public Class frmSaveSearch
 
-    Private Sub frmSaveResults_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub frmSaveSearch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Try
 
             Select Case e.KeyCode
