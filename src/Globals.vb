@@ -1,4 +1,3 @@
-Imports System.Runtime.InteropServices
 Imports System.Data
 Imports System.IO
 
@@ -179,7 +178,6 @@ Module Globals
     Public Sub KillOldCacheEntries()
         Dim diCache As DirectoryInfo
         Dim Files() As FileInfo
-        Dim i As Short = 1
 
         Try
             diCache = New DirectoryInfo(sCachePath)
@@ -260,7 +258,7 @@ Module Globals
     Public Sub ActivatePrevInstance(ByVal argStrAppToFind As String)
         Dim WindowHandle As IntPtr
         Dim PrevHndl As Long
-        Dim AppProcess As New Process
+        Dim AppProcess As Process
         Dim AppName As String
 
         Try
@@ -294,7 +292,6 @@ Module Globals
         Dim lvwItem As ListViewItem
         Dim Files() As FileInfo
         Dim FileDir As DirectoryInfo
-        Dim i As Short = 1
 
         Try
             lvwTarget.Items.Clear()

@@ -7,8 +7,6 @@ Module MetaDocHandlers
     Public Sub BrowserProgressChanged(ByVal sender As Object, _
      ByVal e As System.Windows.Forms.WebBrowserProgressChangedEventArgs)
 
-        Const ThisSub As String = "BrowserProgressChanged"
-
         Dim Browser As WebBrowser = sender
         Dim P As Provider
 
@@ -31,8 +29,6 @@ Module MetaDocHandlers
     Public Sub BrowserDocumentCompleted(ByVal sender As Object, _
   ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs)
 
-        Const ThisSub As String = "BrowserDocumentCompleted"
-
         Dim Browser As WebBrowser = sender
 
         Try
@@ -54,8 +50,6 @@ Module MetaDocHandlers
     End Sub
 
     Private Sub WebDocumentCompleted(ByVal Browser As WebBrowser, ByVal Provider As Provider)
-        Const ThisSub As String = "WebDocumentCompleted"
-
         ' The entry of the search that runs, also when it is a reloaded search that is not cached.
         Dim CacheEntry As ResultCacheEntry = ActiveEntry
 
@@ -143,8 +137,6 @@ Module MetaDocHandlers
     End Function
 
     Public Sub SubmitTimerTick(ByVal sender As Object, ByVal e As System.EventArgs)
-        Const ThisSub As String = "SubmitTimerTick"
-
         Dim t As Timer = sender
         Try
 
@@ -171,8 +163,6 @@ Module MetaDocHandlers
     End Sub
 
     Public Sub SubmitForm(ByVal pgEntry As ProviderGroupEntry)
-
-        Const ThisSub As String = "SubmitForm"
 
         Try
             Dim P As Provider = FindCurrentProvider(pgEntry.ProviderName)

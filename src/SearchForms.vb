@@ -31,8 +31,6 @@ Partial Module SearchForms
 
     Dim Label As FieldLabel
     Dim Field As Field
-    Dim FieldControl As Control
-    Dim TabOrder As Int16 = 0
 
     Try
 
@@ -43,7 +41,7 @@ Partial Module SearchForms
         Next
 
         For Each Field In .Fields
-          FieldControl = CreateField(Field, Container)
+          CreateField(Field, Container)
         Next
 
       End With
@@ -90,7 +88,6 @@ Partial Module SearchForms
 
   Private Function CreateField(ByVal Field As Field, ByRef Container As Control) As Control
 
-    Dim Pane As Pane = Nothing
     Dim FieldControl As Control = Nothing
 
     Try

@@ -1,8 +1,4 @@
-Imports Microsoft.Win32
 Imports System.Drawing.Drawing2D
-Imports System.Threading
-Imports System.Data.OleDb
-Imports System.Drawing.Printing
 
 Partial Public Class frmGasFinder
     Inherits System.Windows.Forms.Form

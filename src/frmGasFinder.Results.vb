@@ -1,9 +1,5 @@
 Imports System.IO
-Imports System.Runtime.Serialization.Formatters.Binary
-Imports System.Xml
 Imports GasFinder.SearchForms
-Imports System.Drawing.Drawing2D
-Imports System.ComponentModel
 
 Partial Public Class frmGasFinder
     Inherits System.Windows.Forms.Form
@@ -21,13 +17,9 @@ Partial Public Class frmGasFinder
         Dim sFieldName As String = Nothing
         Dim sRuleFlag As String
         Dim nIndex As Short
-        Dim pSearchPane As Pane
-        Dim bRet As Boolean
         Dim sValue As String
 
         Try
-
-            pSearchPane = Globals.CurrentSearchForm.Panes(1)
 
             For nIndex = LBound(Rules) To UBound(Rules)
 
@@ -744,8 +736,6 @@ Partial Public Class frmGasFinder
     End Sub
 
     Public Sub ShowResults(ByVal Caller As String)
-        Dim idxResults As Short = 0
-
         Try
             ' bUpdating is True only while the active tab's browser is swapped in.
             bUpdating = True

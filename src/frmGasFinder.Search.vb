@@ -1,6 +1,4 @@
-Imports System.Data.OleDb
 Imports System.IO
-Imports System.Text
 
 Partial Public Class frmGasFinder
     Inherits System.Windows.Forms.Form

@@ -244,12 +244,10 @@ Partial Public Class frmGasFinder
     Private Sub SetSearchForm()
         Dim ds As New DataSet()
         Try
-            Dim dt As DataTable
             Dim sFile As String = sAppPath & "GF.XML"
             If (Dir(sFile) <> vbNullString) Then
                 ds.ReadXml(sFile)
                 With ds
-                    dt = .Tables("SearchParams")
                     CurrentSearchForm = SearchForms.DataSetToSearchForm(ds)
                     ' Runs only after GF.xml has been read, so the picker is initialised from a
                     ' filled CurrentSearchForm.

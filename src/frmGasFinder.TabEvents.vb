@@ -356,7 +356,6 @@ Partial Public Class frmGasFinder
     Private Sub TabListLabelClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
 
         Dim TabNumber As Short
-        Dim LabelSender As Label = sender
 
         Try
             'Collapse List
