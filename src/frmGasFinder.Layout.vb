@@ -36,7 +36,7 @@ Partial Public Class frmGasFinder
             'Fill
             If Tab.Name = ActiveTab Then
                 'Close button
-                pnlCloseTab.Location = New Point(Tab.Panel.Width - 26, 4)
+                pnlCloseTab.Location = New Point(Tab.Panel.Width - TabCloseBoxOfs, 4)
 
                 Dim r1 As Rectangle = New Rectangle(0, 0, Me.Width - 2, Tab.Panel.Height)
                 Dim br1 As LinearGradientBrush = New LinearGradientBrush(r1, Color.White, LightBlue, LinearGradientMode.Vertical)
@@ -362,7 +362,7 @@ Partial Public Class frmGasFinder
             With Tab
                 ' The active text leaves 26 px free, because the close button is placed at Width -
                 ' 26 on the active tab.
-                .ActiveText = FitString(gr, TabFont, .Text, TabWidth - Tab.TextLeft - 26)
+                .ActiveText = FitString(gr, TabFont, .Text, TabWidth - Tab.TextLeft - TabCloseBoxOfs)
                 .InactiveText = FitString(gr, TabFont, .Text, TabWidth - Tab.TextLeft)
             End With
         Catch ex As Exception
