@@ -530,9 +530,6 @@ Partial Public Class frmGasFinder
         Dim C As Control
         Try
 
-            ' Marker syntax is "###(rules|text)", where the rules are separated by "~". For
-            ' example, "###(a~b|&x=1)" gives Old = the whole 13-character marker, then "a~b|&x=1",
-            ' rules "a" and "b", and Change "&x=1".
             With ResultsEntry
                 C = SearchForms.FindControl("txtZipCode", pnlSearchForm)
                 .Zip = C.Text
@@ -555,6 +552,9 @@ Partial Public Class frmGasFinder
 
         Try
 
+            ' Marker syntax is "###(rules|text)", where the rules are separated by "~". For
+            ' example, "###(a~b|&x=1)" gives Old = the whole 13-character marker, Inner "a~b|&x=1",
+            ' rules "a" and "b", and Change "&x=1".
             URL = URLEntry.URL
             Index = InStr(URL, "###(")
             While Not Index = 0
